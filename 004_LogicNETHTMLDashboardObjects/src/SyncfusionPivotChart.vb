@@ -104,7 +104,7 @@ Imports System.Text
 
             ' The consolidated table replaces DataSource, so serialisation and field building
             ' below both see the consolidated columns.
-            DataSource = Logic.NET.DataSetQueryEngine.Consolidator.ConsolidatedDataTable(DataSource)
+            DataSource = Consolidator.ConsolidatedDataTable(DataSource)
 
             ' GetJson sets VarDateFound while serialising, and GetColumnFormat reads it. This
             ' line must therefore run before PrepareData, or date columns get no format or

@@ -112,6 +112,7 @@ Public MustInherit Class dbChartBase
         BottomLeft
         BottomCenter
         BottomRight
+        Left = LeftCenter
     End Enum
 
 

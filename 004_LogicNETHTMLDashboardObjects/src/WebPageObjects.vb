@@ -6,7 +6,6 @@ Imports System.Web.UI
 Imports System.Text
 Imports System.Collections.Generic
 
-Imports System.Drawing
 
 Imports System.Web.Script.Serialization
 

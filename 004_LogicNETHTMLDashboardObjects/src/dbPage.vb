@@ -164,7 +164,7 @@ Public Class dbPage
                 DefaultStatsLabelsStyle.SubFont_Temp4.Size = "14px"
 
                 DefaultStatsLabelsStyle.Border_Temp4 = New BorderStyle
-                DefaultStatsLabelsStyle.Border_Temp4.a = "solid"
+                DefaultStatsLabelsStyle.Border_Temp4.BorderStyle = "solid"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderWidth = "1px"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderColor = "@@color@@"
 
@@ -212,7 +212,7 @@ Public Class dbPage
                 DefaultStatsLabelsStyle.SubFont_Temp4.Size = "14px"
 
                 DefaultStatsLabelsStyle.Border_Temp4 = New BorderStyle
-                DefaultStatsLabelsStyle.Border_Temp4.a = "solid"
+                DefaultStatsLabelsStyle.Border_Temp4.BorderStyle = "solid"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderWidth = "1px"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderColor = "@@color@@"
 
@@ -269,7 +269,7 @@ Public Class dbPage
                 DefaultStatsLabelsStyle.SubFont_Temp4.Size = "14px"
 
                 DefaultStatsLabelsStyle.Border_Temp4 = New BorderStyle
-                DefaultStatsLabelsStyle.Border_Temp4.a = "solid"
+                DefaultStatsLabelsStyle.Border_Temp4.BorderStyle = "solid"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderWidth = "1px"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderColor = "@@color@@"
                 DoNotPlotContainer = False
@@ -377,7 +377,7 @@ Public Class dbPage
                 DefaultStatsLabelsStyle.SubFont_Temp4.Size = "14px"
 
                 DefaultStatsLabelsStyle.Border_Temp4 = New BorderStyle
-                DefaultStatsLabelsStyle.Border_Temp4.a = "solid"
+                DefaultStatsLabelsStyle.Border_Temp4.BorderStyle = "solid"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderWidth = "1px"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderColor = "#7c7d7f"
 
@@ -483,7 +483,7 @@ Public Class dbPage
                 DefaultStatsLabelsStyle.SubFont_Temp4.Size = "14px"
 
                 DefaultStatsLabelsStyle.Border_Temp4 = New BorderStyle
-                DefaultStatsLabelsStyle.Border_Temp4.a = "solid"
+                DefaultStatsLabelsStyle.Border_Temp4.BorderStyle = "solid"
                 DefaultStatsLabelsStyle.Border_Temp4.BorderWidth = "1px"
 
             ' No settings are changed for this template.

@@ -20,9 +20,9 @@ Public Class dbSortablePanel6Col
             ' Each child is built first so its script files, FunctionCall, Script and HTML exist
             ' before they are collected.
             child.Build()
-            For Each Str In child.LstJSFiles
+            For Each JsFile In child.LstJSFiles
                 ' Script tags are de-duplicated by exact text and kept in first-seen order.
-                If Not LstJSFiles.Contains(Str) Then LstJSFiles.Add(Str)
+                If Not LstJSFiles.Contains(JsFile) Then LstJSFiles.Add(JsFile)
             Next
         Next
         For Each child In Children
