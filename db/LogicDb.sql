@@ -1,0 +1,35 @@
+-- Main database (LogicDb): reports, settings, masters and the sales tables split by financial year.
+-- Plain SQL for SQL Server and for the stand-in in stubs/.
+CREATE TABLE QV_Rpt_Access (Code int IDENTITY(1,1) PRIMARY KEY, UserCode int, ReportCode int, Load_Chart_On_Startup bit DEFAULT 0, Load_Pivot_On_Startup bit DEFAULT 0, Adv_DB_Settings ntext, ReportTitle nvarchar(250));
+CREATE TABLE Rpt_Cfg (Rpt_Code int PRIMARY KEY, Rpt_Name nvarchar(100), Rpt_Category nvarchar(50), General_1 ntext, Number float);
+CREATE TABLE Rpt_MyReps (Code int PRIMARY KEY, Rpt_Type nvarchar(10), Menu_P_Code int, Code_Type nvarchar(10), User_Rights nvarchar(250), Rpt_Code int, Link_Lvl_Code int);
+CREATE TABLE RptConfig_Template_Links (Rpt_Template_Code int, Rpt_Config_Code int, Rpt_Sch_Settings nvarchar(250));
+CREATE TABLE RptUser_Template_Links (Rpt_Template_Code int, User_Code int);
+CREATE TABLE FinYearList (Fin_Year nvarchar(8) PRIMARY KEY, Date_1 datetime, Date_2 datetime, Deleted bit DEFAULT 0);
+CREATE TABLE Branch_Mst (Branch_Code int PRIMARY KEY, Branch_Name nvarchar(100));
+CREATE TABLE Calendar_Period_Mst (DateOfYear datetime PRIMARY KEY, DayOfMonth int, DayOfYear int, WeekOfYear int, DayOfWeek int, DayOfWeekName nvarchar(10), MonthOfYear int, MonthOfYearName nvarchar(10), FinYearMonth int, QuarterOfYear int, QuarterOfYearName nvarchar(10), QuarterOfFinYear int, QuarterOfFinYearName nvarchar(10), CalendarYear int, FinancialYear int);
+CREATE TABLE Accounts (act_code int PRIMARY KEY, act_name nvarchar(100), act_type nvarchar(10), agent_code int);
+CREATE TABLE Agents_Brokers (Code int PRIMARY KEY, Agent_Name nvarchar(100));
+CREATE TABLE Comp_Mst (comp_code int PRIMARY KEY, comp_name nvarchar(100), comp_short_name nvarchar(20));
+CREATE TABLE Group_Mst (group_code int PRIMARY KEY, group_name nvarchar(100), H_Grp_Code int, level_h float, level_v float, Group_Short_Name nvarchar(20));
+CREATE TABLE Item_Color_Mst (Color_Code int PRIMARY KEY, Color_Name nvarchar(50), Color_Short_Name nvarchar(10));
+CREATE TABLE It_Mst_Names (Item_Name_Code int PRIMARY KEY, Item_Name nvarchar(100));
+CREATE TABLE It_Mst_Hd (item_hd_code int PRIMARY KEY, item_hd_name nvarchar(100), comp_code int, group_code int, Color_Code int, Item_Name_Code int, Group_Code2 int, Group_Code3 int, Group_Code4 int, Group_Code5 int, Group_Code6 int, Group_Code7 int, Group_Code8 int, Group_Code9 int, Group_Code10 int, Group_Code11 int, Group_Code12 int, Group_Code13 int, Group_Code14 int, Group_Code15 int, Group_Code16 int, Group_Code17 int, Group_Code18 int, Group_Code19 int, Group_Code20 int, Group_Code21 int, Group_Code22 int, Group_Code23 int, Group_Code24 int, Group_Code25 int, Group_Code26 int, Group_Code27 int, Group_Code28 int, Group_Code29 int, Group_Code30 int);
+CREATE TABLE It_Mst_Det (item_det_code int PRIMARY KEY, item_hd_code int, pack_code int, Sale_Rate decimal(18,2), MRP decimal(18,2));
+CREATE TABLE Pack_Mst (Pack_code int PRIMARY KEY, Pack_Name nvarchar(50), Pack_Short_Name nvarchar(10));
+CREATE TABLE Lot_Mst (lot_code int PRIMARY KEY, item_det_code int, lot_number nvarchar(20), exp_dmg nvarchar(1));
+CREATE TABLE Cust_Mst_Hd (Cust_Hd_Code int PRIMARY KEY, Address nvarchar(250), Mobile_No nvarchar(20), Branch_Code int);
+CREATE TABLE Cust_Mst_Det (Cust_Code int PRIMARY KEY, Cust_Hd_Code int, First_Name nvarchar(50), Last_Name nvarchar(50));
+CREATE TABLE Setup_Masters (Code int PRIMARY KEY, Mst_Name nvarchar(100), Mst_Type nvarchar(10));
+CREATE TABLE CC_No_Mst (CC_No_Code int PRIMARY KEY, CC_Code int);
+CREATE TABLE Sl_Head20252026 (Vouch_Code int PRIMARY KEY, Vouch_Num nvarchar(20), Vouch_Date datetime, Cust_Code int, Branch_Code int, act_code int, Deleted bit DEFAULT 0, agent_code int, Member_Code int, MPM_Code int DEFAULT 0, pay_mode nvarchar(2), gross_amt float, net_amt float);
+CREATE TABLE Sl_Txn20252026 (Code int IDENTITY(1,1) PRIMARY KEY, Vouch_Code int, Item_Det_Code int, lot_code int, Agent_Code int, Deleted bit DEFAULT 0, Tot_Qty float, Calc_Net_Amt float);
+CREATE TABLE SL_MPM20252026 (Code int PRIMARY KEY, Vouch_Code int, Cash_Amount float, Credit_Amount float, CC_Amount float, Cheque_Amount float, Gift_Vouch_Amount float);
+CREATE TABLE Sl_CC_Det20252026 (Code int PRIMARY KEY, MPM_Code int, Vouch_Code int, CC_No_Code int, CC_Amount float);
+CREATE TABLE Sl_Head20262027 (Vouch_Code int PRIMARY KEY, Vouch_Num nvarchar(20), Vouch_Date datetime, Cust_Code int, Branch_Code int, act_code int, Deleted bit DEFAULT 0, agent_code int, Member_Code int, MPM_Code int DEFAULT 0, pay_mode nvarchar(2), gross_amt float, net_amt float);
+CREATE TABLE Sl_Txn20262027 (Code int IDENTITY(1,1) PRIMARY KEY, Vouch_Code int, Item_Det_Code int, lot_code int, Agent_Code int, Deleted bit DEFAULT 0, Tot_Qty float, Calc_Net_Amt float);
+CREATE TABLE SL_MPM20262027 (Code int PRIMARY KEY, Vouch_Code int, Cash_Amount float, Credit_Amount float, CC_Amount float, Cheque_Amount float, Gift_Vouch_Amount float);
+CREATE TABLE Sl_CC_Det20262027 (Code int PRIMARY KEY, MPM_Code int, Vouch_Code int, CC_No_Code int, CC_Amount float);
+INSERT INTO FinYearList (Fin_Year, Date_1, Date_2, Deleted) VALUES ('20252026', '2025-04-01 00:00:00', '2026-03-31 00:00:00', 0);
+INSERT INTO FinYearList (Fin_Year, Date_1, Date_2, Deleted) VALUES ('20262027', '2026-04-01 00:00:00', '2027-03-31 00:00:00', 0);
+INSERT INTO Branch_Mst (Branch_Code, Branch_Name) VALUES (1, 'Main Branch');
