@@ -76,6 +76,12 @@ Public MustInherit Class dbChartBase
         sparkline = 1002
         grid = 1003
         Auto = 9999
+        DrillDownChart = PivotChart
+        Flat = funnel
+        AreaChart = Area
+        BarChart = bar
+        PieChart = Pie
+        LineChart = Line
     End Enum
 
     Public Enum dbPivotChartType
@@ -112,7 +118,10 @@ Public MustInherit Class dbChartBase
         BottomLeft
         BottomCenter
         BottomRight
+        Auto
         Left = LeftCenter
+        Right = RightCenter
+        Top = TopCenter
     End Enum
 
 

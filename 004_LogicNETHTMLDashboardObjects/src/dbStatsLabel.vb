@@ -19,6 +19,10 @@ Imports System.Drawing
         dbContainer6Cols
         dbContainer8Cols
         dbContainer12Cols
+        Size3 = dbContainer12Cols
+        Size6 = dbContainer6Cols
+        Size9 = dbContainer4Cols
+        Size12 = dbContainer3Cols
     End Enum
 
     ''' <summary>

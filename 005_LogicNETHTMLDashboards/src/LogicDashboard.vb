@@ -1,4 +1,4 @@
-Imports System.Drawing
+Imports Color = System.Drawing.Color
 Imports System.Xml
 Imports Logic.NET.HTMLDashboardObjects
 Imports System.Text
@@ -2185,6 +2185,11 @@ Public Class LogicDashboard
         WeekToWeek
         TodayYesterday
         YearToYear
+        NotSet = None
+        Month_to_Month = TodayYesterday
+        Week_to_Week = WeekToWeek
+        Year_to_Year = MonthToMonth
+        Custom_Year_Comparison = YearToYear
     End Enum
 #Region "IDisposable Support"
     Private disposedValue As Boolean ' To detect redundant calls
