@@ -2,6 +2,7 @@
 -- Plain SQL for SQL Server and for the stand-in in stubs/.
 CREATE TABLE Company (Company_Code int PRIMARY KEY, Company_Name nvarchar(100), GS_Group_Code int);
 CREATE TABLE User_Det (User_Code int PRIMARY KEY, User_Name nvarchar(50), Group_Code int, GS_Group_Code int, Supervisor bit DEFAULT 0);
+CREATE TABLE User_Access_Rights (User_Code int, Access_Right nvarchar(50), Access_Value nvarchar(10));
 CREATE TABLE User_Gs_Groups (Group_Code int PRIMARY KEY, Setting ntext);
 CREATE TABLE Global_Setting (Setting_Type nvarchar(10) PRIMARY KEY, Setting ntext);
 CREATE TABLE Menu_P (Code int IDENTITY(1,1) PRIMARY KEY, Prog_Category nvarchar(10), Rpt_Category nvarchar(50), Class_Name nvarchar(100));

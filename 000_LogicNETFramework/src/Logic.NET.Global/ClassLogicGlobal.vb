@@ -19,6 +19,17 @@ Namespace Logic.NET.Global
         Public Property PropLogicDB As LogicDataConnection
         Public Property PropLogicDBNET As LogicDataConnection
         Public Property PropCompanyInfo As LogicDataConnection
+        Public Property PropClsCompanyDetails As New ClassCompanyDetails
+        Public Property ClsRDPUserSettings As New ClassRDPUserSettings
+    End Class
+
+    Public Class ClassCompanyDetails
+        Public Property CompanyName As String
+    End Class
+
+    ''' <summary>Whether the user works over Remote Desktop, where the program limits what it offers.</summary>
+    Public Class ClassRDPUserSettings
+        Public Property SystemUnderRDPMode As Boolean
     End Class
 
 End Namespace

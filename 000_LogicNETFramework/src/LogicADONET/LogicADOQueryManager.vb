@@ -105,7 +105,7 @@ Namespace LogicADONET
         End Function
 
         Public Function ExecuteQuery() As DataTable
-            Return Conn.ExecuteQuery(ToString, Parameters)
+            Return Conn.RunQuery(ToString, Parameters)
         End Function
 
         ''' <summary>Rows PageSize*(PageNumber-1)+1 .. PageSize*PageNumber of the result (PageNumber from 1).</summary>

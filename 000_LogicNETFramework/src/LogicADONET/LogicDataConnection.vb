@@ -51,6 +51,23 @@ Namespace LogicADONET
             Return Cmd
         End Function
 
+        Private Shared Function ToParameters(ByVal Values As Object()) As List(Of DbParameterInfo)
+            Return Values.Select(Function(v, i) New DbParameterInfo With {.Name = "@p" & i, .Type = DbTypeOf(v), .Value = v}).ToList
+        End Function
+
+        Friend Shared Function DbTypeOf(ByVal Value As Object) As DbType
+            If Value Is Nothing OrElse IsDBNull(Value) Then Return DbType.Object
+            Select Case Type.GetTypeCode(Value.GetType)
+                Case TypeCode.Boolean : Return DbType.Boolean
+                Case TypeCode.DateTime : Return DbType.DateTime
+                Case TypeCode.Int16, TypeCode.Int32 : Return DbType.Int32
+                Case TypeCode.Int64 : Return DbType.Int64
+                Case TypeCode.Decimal : Return DbType.Decimal
+                Case TypeCode.Double, TypeCode.Single : Return DbType.Double
+                Case Else : Return DbType.String
+            End Select
+        End Function
+
         Public Function CreateParameter(ByVal Name As String, ByVal Value As Object) As DbParameter
             Dim P As DbParameter = Factory.CreateParameter
             P.ParameterName = Name
@@ -58,11 +75,12 @@ Namespace LogicADONET
             Return P
         End Function
 
-        Public Function ExecuteQuery(ByVal Sql As String) As DataTable
-            Return ExecuteQuery(Sql, Nothing)
+        ''' <summary>The rows of Sql; Values are its parameters @p0, @p1, ...</summary>
+        Public Function ExecuteQuery(ByVal Sql As String, ParamArray Values As Object()) As DataTable
+            Return RunQuery(Sql, ToParameters(Values))
         End Function
 
-        Friend Function ExecuteQuery(ByVal Sql As String, ByVal Parameters As IEnumerable(Of DbParameterInfo)) As DataTable
+        Friend Function RunQuery(ByVal Sql As String, ByVal Parameters As IEnumerable(Of DbParameterInfo)) As DataTable
             Dim Dt As New DataTable
             Using Cmd As DbCommand = CreateCommand(Sql, Parameters), Reader As DbDataReader = Cmd.ExecuteReader
                 For i As Integer = 0 To Reader.FieldCount - 1
@@ -87,17 +105,17 @@ Namespace LogicADONET
             Return Dt
         End Function
 
-        Public Function ExecuteScaler(ByVal Sql As String) As Object
-            Using Cmd As DbCommand = CreateCommand(Sql)
+        Public Function ExecuteScaler(ByVal Sql As String, ParamArray Values As Object()) As Object
+            Using Cmd As DbCommand = CreateCommand(Sql, ToParameters(Values))
                 Return Cmd.ExecuteScalar
             End Using
         End Function
 
-        Public Function ExecuteNonQuery(ByVal Sql As String) As Integer
-            Return ExecuteNonQuery(Sql, Nothing)
+        Public Function ExecuteNonQuery(ByVal Sql As String, ParamArray Values As Object()) As Integer
+            Return RunNonQuery(Sql, ToParameters(Values))
         End Function
 
-        Friend Function ExecuteNonQuery(ByVal Sql As String, ByVal Parameters As IEnumerable(Of DbParameterInfo)) As Integer
+        Friend Function RunNonQuery(ByVal Sql As String, ByVal Parameters As IEnumerable(Of DbParameterInfo)) As Integer
             Using Cmd As DbCommand = CreateCommand(Sql, Parameters)
                 Return Cmd.ExecuteNonQuery
             End Using

@@ -89,34 +89,21 @@ Namespace LogicADONET
                 Dim Changed As Boolean = If(Adding, Not IsDBNull(Row(Col)), Not Row(Col).Equals(Row(Col, DataRowVersion.Original)))
                 If Changed Then
                     Names.Add(Col.ColumnName)
-                    Params.Add(New DbParameterInfo With {.Name = "@p" & Params.Count, .Type = DbTypeOf(Row(Col)), .Value = Row(Col)})
+                    Params.Add(New DbParameterInfo With {.Name = "@p" & Params.Count, .Type = LogicDataConnection.DbTypeOf(Row(Col)), .Value = Row(Col)})
                 End If
             Next
             If Names.Count > 0 Then
                 If Adding Then
-                    Conn.ExecuteNonQuery("INSERT INTO " & TableName & " (" & String.Join(", ", Names) & ") VALUES (" & String.Join(", ", Params.Select(Function(p) p.Name)) & ")", Params)
+                    Conn.RunNonQuery("INSERT INTO " & TableName & " (" & String.Join(", ", Names) & ") VALUES (" & String.Join(", ", Params.Select(Function(p) p.Name)) & ")", Params)
                 Else
                     Dim Key As DataColumn = DTTable.Columns(0)
-                    Params.Add(New DbParameterInfo With {.Name = "@key", .Type = DbTypeOf(Row(Key, DataRowVersion.Original)), .Value = Row(Key, DataRowVersion.Original)})
-                    Conn.ExecuteNonQuery("UPDATE " & TableName & " SET " & String.Join(", ", Names.Select(Function(n, i) n & " = @p" & i)) & " WHERE " & Key.ColumnName & " = @key", Params)
+                    Params.Add(New DbParameterInfo With {.Name = "@key", .Type = LogicDataConnection.DbTypeOf(Row(Key, DataRowVersion.Original)), .Value = Row(Key, DataRowVersion.Original)})
+                    Conn.RunNonQuery("UPDATE " & TableName & " SET " & String.Join(", ", Names.Select(Function(n, i) n & " = @p" & i)) & " WHERE " & Key.ColumnName & " = @key", Params)
                 End If
             End If
             Row.AcceptChanges()
             Adding = False
         End Sub
-
-        Private Shared Function DbTypeOf(ByVal Value As Object) As DbType
-            If IsDBNull(Value) Then Return DbType.Object
-            Select Case Type.GetTypeCode(Value.GetType)
-                Case TypeCode.Boolean : Return DbType.Boolean
-                Case TypeCode.DateTime : Return DbType.DateTime
-                Case TypeCode.Int16, TypeCode.Int32 : Return DbType.Int32
-                Case TypeCode.Int64 : Return DbType.Int64
-                Case TypeCode.Decimal : Return DbType.Decimal
-                Case TypeCode.Double, TypeCode.Single : Return DbType.Double
-                Case Else : Return DbType.String
-            End Select
-        End Function
 
         Public Sub CloseRecordset()
             DTTable = Nothing
