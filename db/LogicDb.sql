@@ -33,3 +33,5 @@ CREATE TABLE Sl_CC_Det20262027 (Code int PRIMARY KEY, MPM_Code int, Vouch_Code i
 INSERT INTO FinYearList (Fin_Year, Date_1, Date_2, Deleted) VALUES ('20252026', '2025-04-01 00:00:00', '2026-03-31 00:00:00', 0);
 INSERT INTO FinYearList (Fin_Year, Date_1, Date_2, Deleted) VALUES ('20262027', '2026-04-01 00:00:00', '2027-03-31 00:00:00', 0);
 INSERT INTO Branch_Mst (Branch_Code, Branch_Name) VALUES (1, 'Main Branch');
+INSERT INTO Rpt_Cfg (Rpt_Code, Rpt_Name, Rpt_Category) VALUES (101, 'Sales Lines', 'SALES_LINES');
+INSERT INTO Rpt_Cfg (Rpt_Code, Rpt_Name, Rpt_Category) VALUES (102, 'Sales by Payment Mode', 'SALES_PAYMODE');

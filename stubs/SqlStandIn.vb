@@ -3,7 +3,8 @@
 ' command's text is rewritten before it runs: WITH (NOLOCK|READPAST) hints dropped, TOP n made a
 ' LIMIT of its own SELECT, CONVERT(DATETIME|SmallDateTime, x, 103) of dd/MM/yyyy text made the
 ' stored date form, True/False made 1/0, "int IDENTITY(1,1)" made SQLite's INTEGER key. Dates are
-' stored as "yyyy-MM-dd HH:mm:ss", so they compare as dates. A database file that doesn't exist
+' stored as "yyyy-MM-dd HH:mm:ss", so they compare as dates; nvarchar/ntext columns compare
+' without case, as SQL Server's default collation does. A database file that doesn't exist
 ' is created from the SQL script named by the connection string's "Schema" key.
 ' Registered in App.config under <system.data><DbProviderFactories> as "Logic.SqlStandIn".
 Imports System.Data.Common
@@ -214,6 +215,7 @@ Namespace Logic.SqlStandIn
             Sql = ReplaceOutsideQuotes(Sql, "\bTrue\b", "1")
             Sql = ReplaceOutsideQuotes(Sql, "\bFalse\b", "0")
             Sql = ReplaceOutsideQuotes(Sql, "\bint\s+IDENTITY\s*\(\s*\d+\s*,\s*\d+\s*\)", "INTEGER")
+            Sql = ReplaceOutsideQuotes(Sql, "\b(nvarchar\s*\(\s*\d+\s*\)|ntext)", "$1 COLLATE NOCASE")
             Return MoveTopToLimit(Sql)
         End Function
 

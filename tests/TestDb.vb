@@ -12,8 +12,9 @@ Public Module TestDb
 
     Public Function NewSession() As ClassGlobalBase
         Dim Db As LogicDataConnection = NewDatabase("LogicDb")
-        Dim Session As New ClassLogicGlobal With {.User_Code = 1, .Financial_Year = "20262027", .Cod_BranchCode = 1, .PropLogicDB = Db, .PropLogicDBNET = Db, .PropCompanyInfo = NewDatabase("CompanyInfo")}
-        Return New ClassGlobalBase With {.ClsLogicGlobal = Session}
+        Dim Session As New ClassLogicGlobal With {.User_Code = 1, .IsSupervisorUser = True, .Financial_Year = "20262027", .Cod_BranchCode = 1, .Cod_Sh = "SH01", .Cod_SoftwarePackage = "LA",
+            .InstallPath = IO.Path.GetDirectoryName(Db.ExecuteScaler("SELECT file FROM pragma_database_list")), .PropLogicDB = Db, .PropLogicDBNET = Db, .PropCompanyInfo = NewDatabase("CompanyInfo")}
+        Return New ClassGlobalBase With {.ClsLogicGlobal = Session, .ClsAccessRights = New ClassAccessRights(Session)}
     End Function
 
     Public Sub Exec(ByVal Db As LogicDataConnection, ParamArray Statements As String())

@@ -323,6 +323,7 @@ EndRoutin:
             _FrmDBViewer.PropClass = ClsRep
             ClsRep.UpdateToolBar()
             _FrmDBViewer.UserCode = UserCode
+            _FrmDBViewer.SilentMode = True
             _FrmDBViewer.DashboardAdv(Path, True)
             reportinfo.Path = _FrmDBViewer.PropHtmlFilePath
             reportinfo.Type = "Dashboard"
@@ -346,6 +347,7 @@ EndRoutin:
             _FrmDBViewer.PropClass = ClsRep
             _FrmDBViewer.UserCode = UserCode
             _FrmDBViewer.PropLoadOnStartup = True
+            _FrmDBViewer.SilentMode = True
             _FrmDBViewer.PivotTable(Path, True, False)
             reportinfo.Path = _FrmDBViewer.PropHtmlFilePath
             reportinfo.Type = "Pivot"

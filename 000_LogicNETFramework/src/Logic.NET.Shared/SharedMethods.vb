@@ -1,6 +1,7 @@
 Imports System.Configuration
 Imports System.Windows.Forms
 Imports Logic.NET.Global
+Imports Logic.NET.GlobalClasses
 Imports Logic.NET.LogicCommDll
 Imports LogicADONET
 
@@ -16,6 +17,7 @@ Namespace Logic.NET.[Shared]
         Public Property ClsLOGICGlobal As ClassLogicGlobal
         Public Property ClsGlobalBaseShared As ClassGlobalBase
         Public Property ClsAccessRights As ClassAccessRights
+        Public Property ClsGlobalClasses As ClassGlobalClasses
 
         Public ReadOnly Property DbLogicDb As LogicDataConnection
             Get
@@ -70,6 +72,7 @@ Namespace Logic.NET.[Shared]
             End With
             ClsAccessRights = New ClassAccessRights(ClsLOGICGlobal)
             ClsGlobalBaseShared = New ClassGlobalBase With {.ClsLogicGlobal = ClsLOGICGlobal, .ClsAccessRights = ClsAccessRights}
+            ClsGlobalClasses = New ClassGlobalClasses(ClsGlobalBaseShared)
         End Sub
 
         Public Sub DisplayError(ByVal ex As Exception)
@@ -84,6 +87,7 @@ Namespace Logic.NET.[Shared]
             ClsLOGICGlobal = Nothing
             ClsGlobalBaseShared = Nothing
             ClsAccessRights = Nothing
+            ClsGlobalClasses = Nothing
         End Sub
     End Module
 

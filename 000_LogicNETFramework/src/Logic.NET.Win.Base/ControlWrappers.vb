@@ -87,7 +87,6 @@ Namespace Logic.NET.Win.Base
 
         Public Sub Focus()
             RaiseEvent FocusRequested(Me, EventArgs.Empty)
-            If Owner IsNot Nothing Then Owner.RaiseControlActivated(Me)
         End Sub
 
         Public Sub SuspendLayout()
@@ -311,6 +310,24 @@ Namespace Logic.NET.Win.Base
             If Checks(Index) = Value Then Exit Sub
             Checks(Index) = Value
             OnPropertyChanged("Checked")
+        End Sub
+    End Class
+
+    ''' <summary>A list of items (a list view's rows).</summary>
+    Public Class ClassLogicListViewWrapper
+        Inherits LogicClassControlBase
+        Public ReadOnly Property Items As LogicItemCollection
+        Public Sub New(ByVal Owner As LogicFormWrapper)
+            MyBase.New(Owner)
+            Items = New LogicItemCollection(Me)
+            AddHandler Items.Changed, Sub() OnPropertyChanged("Items")
+        End Sub
+    End Class
+
+    Public Class ClassLogicProgressBarWrapper
+        Inherits LogicClassControlBase
+        Public Sub New(ByVal Owner As LogicFormWrapper)
+            MyBase.New(Owner)
         End Sub
     End Class
 
