@@ -30,6 +30,7 @@ Public Class ClassDashboard
     Private Sub InitalizeMDIForm()
         If (_MdiContainer Is Nothing OrElse _MdiContainer.IsDisposed) Then
             _MdiContainer = New MdiForm()
+            LogicFormWrapper.FormsManager = New ClassDashboardFormsManager
             _MdiContainer.PropMenuType = MdiForm.MenuTypeEnum.SideMenuStrip
             _MdiContainer.PropAutoCloseMDI = True
             AddHandler _MdiContainer.MenuItemClicked, AddressOf MenuClickHandler
