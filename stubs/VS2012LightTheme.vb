@@ -22,13 +22,16 @@ Namespace WeifenLuo.WinFormsUI.Docking
                 .DockPaneSplitterControlFactory = New Factory
                 .DockOutlineFactory = New Factory
                 .DockIndicatorFactory = New Factory
+                .PaneIndicatorFactory = New Factory
+                .PanelIndicatorFactory = New Factory
             End With
         End Sub
 
         Private Class Factory
             Implements DockPanelExtender.IDockWindowFactory, DockPanelExtender.IDockPaneStripFactory, DockPanelExtender.IDockPaneCaptionFactory,
                 DockPanelExtender.IAutoHideStripFactory, DockPanelExtender.IAutoHideWindowFactory, DockPanelExtender.IWindowSplitterControlFactory,
-                DockPanelExtender.IDockPaneSplitterControlFactory, DockPanelExtender.IDockOutlineFactory, DockPanelExtender.IDockIndicatorFactory
+                DockPanelExtender.IDockPaneSplitterControlFactory, DockPanelExtender.IDockOutlineFactory, DockPanelExtender.IDockIndicatorFactory,
+                DockPanelExtender.IPaneIndicatorFactory, DockPanelExtender.IPanelIndicatorFactory
 
             Public Function CreateDockWindow(dockPanel As DockPanel, dockState As DockState) As DockWindow Implements DockPanelExtender.IDockWindowFactory.CreateDockWindow
                 Return New FlatDockWindow(dockPanel, dockState)
@@ -57,6 +60,103 @@ Namespace WeifenLuo.WinFormsUI.Docking
             Public Function CreateDockIndicator(handler As DockPanel.DockDragHandler) As DockPanel.DockDragHandler.DockIndicator Implements DockPanelExtender.IDockIndicatorFactory.CreateDockIndicator
                 Return New DockPanel.DockDragHandler.DockIndicator(handler)
             End Function
+            Public Function CreatePaneIndicator(theme As ThemeBase) As DockPanel.IPaneIndicator Implements DockPanelExtender.IPaneIndicatorFactory.CreatePaneIndicator
+                Return New Indicator
+            End Function
+            Public Function CreatePanelIndicator(style As DockStyle, theme As ThemeBase) As DockPanel.IPanelIndicator Implements DockPanelExtender.IPanelIndicatorFactory.CreatePanelIndicator
+                Return New Indicator With {.Status = style}
+            End Function
+        End Class
+
+        ''' <summary>A plain square marking where a dragged pane would dock.</summary>
+        Private Class Indicator
+            Inherits PictureBox
+            Implements DockPanel.IPaneIndicator, DockPanel.IPanelIndicator
+
+            Public Sub New()
+                Size = New Size(24, 24)
+                BackColor = Color.SteelBlue
+            End Sub
+
+            Public Property Status As DockStyle Implements DockPanel.IHitTest.Status
+
+            Public Function HitTest(pt As Point) As DockStyle Implements DockPanel.IHitTest.HitTest
+                Return If(Visible AndAlso Bounds.Contains(Parent.PointToClient(pt)), Status, DockStyle.None)
+            End Function
+
+            Public Property IndicatorLocation As Point Implements DockPanel.IPaneIndicator.Location, DockPanel.IPanelIndicator.Location
+                Get
+                    Return Location
+                End Get
+                Set(value As Point)
+                    Location = value
+                End Set
+            End Property
+
+            Public Property IndicatorVisible As Boolean Implements DockPanel.IPaneIndicator.Visible, DockPanel.IPanelIndicator.Visible
+                Get
+                    Return Visible
+                End Get
+                Set(value As Boolean)
+                    Visible = value
+                End Set
+            End Property
+
+            Public ReadOnly Property IndicatorLeft As Integer Implements DockPanel.IPaneIndicator.Left
+                Get
+                    Return Left
+                End Get
+            End Property
+
+            Public ReadOnly Property IndicatorTop As Integer Implements DockPanel.IPaneIndicator.Top
+                Get
+                    Return Top
+                End Get
+            End Property
+
+            Public ReadOnly Property IndicatorRight As Integer Implements DockPanel.IPaneIndicator.Right
+                Get
+                    Return Right
+                End Get
+            End Property
+
+            Public ReadOnly Property IndicatorBottom As Integer Implements DockPanel.IPaneIndicator.Bottom
+                Get
+                    Return Bottom
+                End Get
+            End Property
+
+            Public ReadOnly Property IndicatorClientRectangle As Rectangle Implements DockPanel.IPaneIndicator.ClientRectangle
+                Get
+                    Return ClientRectangle
+                End Get
+            End Property
+
+            Public ReadOnly Property IndicatorBounds As Rectangle Implements DockPanel.IPanelIndicator.Bounds
+                Get
+                    Return Bounds
+                End Get
+            End Property
+
+            Public ReadOnly Property IndicatorWidth As Integer Implements DockPanel.IPaneIndicator.Width, DockPanel.IPanelIndicator.Width
+                Get
+                    Return Width
+                End Get
+            End Property
+
+            Public ReadOnly Property IndicatorHeight As Integer Implements DockPanel.IPaneIndicator.Height, DockPanel.IPanelIndicator.Height
+                Get
+                    Return Height
+                End Get
+            End Property
+
+            Public ReadOnly Property DisplayingGraphicsPath As GraphicsPath Implements DockPanel.IPaneIndicator.DisplayingGraphicsPath
+                Get
+                    Dim Path As New GraphicsPath
+                    Path.AddRectangle(ClientRectangle)
+                    Return Path
+                End Get
+            End Property
         End Class
 
         Private Class FlatDockWindow
@@ -80,6 +180,10 @@ Namespace WeifenLuo.WinFormsUI.Docking
             End Function
 
             Protected Overrides Sub EnsureTabVisible(content As IDockContent)
+            End Sub
+
+            Protected Overrides Sub OnRefreshChanges()
+                Invalidate()
             End Sub
 
             Protected Overrides Function GetTabBounds(tab As Tab) As Rectangle

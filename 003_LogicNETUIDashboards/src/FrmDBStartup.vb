@@ -117,7 +117,7 @@ Public Class FrmDBStartup
 
             ' Counts down once per viewer Loaded event; the window is brought forward when it
             ' reaches zero.
-            VarObjectsToLoad = VarLstDBObjects.Count
+            VarObjectsToLoad = VarLstDBObjects.Where(Function(f) Not String.IsNullOrEmpty(f.Path)).Count
 
             For Each FileInfo In VarLstDBObjects
 

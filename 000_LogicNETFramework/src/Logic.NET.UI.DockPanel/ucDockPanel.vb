@@ -24,8 +24,8 @@ Namespace Logic.NET.UI.DockPanel
             Frm.Dock = DockStyle.Fill
             Content.Controls.Add(Frm)
             AddHandler Content.FormClosed, Sub() Frm.Close()
-            Frm.Show()
             Content.Show(Me, CType(State, DockState))
+            Frm.Show()
         End Sub
     End Class
 
