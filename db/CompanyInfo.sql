@@ -13,6 +13,7 @@ CREATE TABLE Menu_Trade (Code int IDENTITY(1,1) PRIMARY KEY, Prog_Category nvarc
 CREATE TABLE Menu_POS (Code int IDENTITY(1,1) PRIMARY KEY, Prog_Category nvarchar(10), Rpt_Category nvarchar(50), Class_Name nvarchar(100));
 CREATE TABLE Menu_LAcct (Code int IDENTITY(1,1) PRIMARY KEY, Prog_Category nvarchar(10), Rpt_Category nvarchar(50), Class_Name nvarchar(100));
 INSERT INTO Company (Company_Code, Company_Name, GS_Group_Code) VALUES (1, 'Logic Retail', 0);
+INSERT INTO Global_Setting (Setting_Type, Setting) VALUES ('GEN', '~REFRESH-SL-TAXES|0');
 INSERT INTO User_Det (User_Code, User_Name, Group_Code, GS_Group_Code, Supervisor) VALUES (1, 'ADMIN', 0, 0, 1);
 INSERT INTO Menu_P (Prog_Category, Rpt_Category, Class_Name) VALUES ('RPT', 'SALES_LINES', 'ClassSalesLines');
 INSERT INTO Menu_P (Prog_Category, Rpt_Category, Class_Name) VALUES ('RPT', 'SALES_PAYMODE', 'ClassSalesByPaymentMode');

@@ -12,6 +12,8 @@ CREATE TABLE Accounts (act_code int PRIMARY KEY, act_name nvarchar(100), act_typ
 CREATE TABLE Agents_Brokers (Code int PRIMARY KEY, Agent_Name nvarchar(100));
 CREATE TABLE Comp_Mst (comp_code int PRIMARY KEY, comp_name nvarchar(100), comp_short_name nvarchar(20));
 CREATE TABLE Group_Mst (group_code int PRIMARY KEY, group_name nvarchar(100), H_Grp_Code int, level_h float, level_v float, Group_Short_Name nvarchar(20));
+CREATE TABLE Group_Taxes (Code int IDENTITY(1,1) PRIMARY KEY, Group_Code int, Tax_Reg_Code int, Tax_Rate float, Act_Code int);
+CREATE TABLE Tax_Regions (Tax_Reg_Code int PRIMARY KEY, Tax_Reg_Name nvarchar(50), GST_Type int);
 CREATE TABLE Item_Color_Mst (Color_Code int PRIMARY KEY, Color_Name nvarchar(50), Color_Short_Name nvarchar(10));
 CREATE TABLE It_Mst_Names (Item_Name_Code int PRIMARY KEY, Item_Name nvarchar(100));
 CREATE TABLE It_Mst_Hd (item_hd_code int PRIMARY KEY, item_hd_name nvarchar(100), comp_code int, group_code int, Color_Code int, Item_Name_Code int, Group_Code2 int, Group_Code3 int, Group_Code4 int, Group_Code5 int, Group_Code6 int, Group_Code7 int, Group_Code8 int, Group_Code9 int, Group_Code10 int, Group_Code11 int, Group_Code12 int, Group_Code13 int, Group_Code14 int, Group_Code15 int, Group_Code16 int, Group_Code17 int, Group_Code18 int, Group_Code19 int, Group_Code20 int, Group_Code21 int, Group_Code22 int, Group_Code23 int, Group_Code24 int, Group_Code25 int, Group_Code26 int, Group_Code27 int, Group_Code28 int, Group_Code29 int, Group_Code30 int);
@@ -35,3 +37,11 @@ INSERT INTO FinYearList (Fin_Year, Date_1, Date_2, Deleted) VALUES ('20262027', 
 INSERT INTO Branch_Mst (Branch_Code, Branch_Name) VALUES (1, 'Main Branch');
 INSERT INTO Rpt_Cfg (Rpt_Code, Rpt_Name, Rpt_Category) VALUES (101, 'Sales Lines', 'SALES_LINES');
 INSERT INTO Rpt_Cfg (Rpt_Code, Rpt_Name, Rpt_Category) VALUES (102, 'Sales by Payment Mode', 'SALES_PAYMODE');
+INSERT INTO Tax_Regions (Tax_Reg_Code, Tax_Reg_Name, GST_Type) VALUES (1, 'CGST/SGST', 1);
+INSERT INTO Tax_Regions (Tax_Reg_Code, Tax_Reg_Name, GST_Type) VALUES (2, 'IGST', 2);
+INSERT INTO Tax_Regions (Tax_Reg_Code, Tax_Reg_Name, GST_Type) VALUES (3, 'CGST/SGST (INCL)', 1);
+INSERT INTO Tax_Regions (Tax_Reg_Code, Tax_Reg_Name, GST_Type) VALUES (4, 'IGST (INCL)', 2);
+INSERT INTO Tax_Regions (Tax_Reg_Code, Tax_Reg_Name, GST_Type) VALUES (5, 'CGST/SGST O', 1);
+INSERT INTO Tax_Regions (Tax_Reg_Code, Tax_Reg_Name, GST_Type) VALUES (6, 'IGST O', 2);
+INSERT INTO Tax_Regions (Tax_Reg_Code, Tax_Reg_Name, GST_Type) VALUES (7, 'CGST/SGST (INCL) O', 1);
+INSERT INTO Tax_Regions (Tax_Reg_Code, Tax_Reg_Name, GST_Type) VALUES (8, 'IGST (INCL) O', 2);

@@ -15,7 +15,7 @@ Public Class ReportTests
         AddMasters(Db, Enumerable.Range(1, 8).Select(Function(d) Today.AddDays(-d)).ToArray)
         AddSale(Db, 1, Today.AddDays(-2), 3, 300)
         AddSale(Db, 2, Today.AddDays(-3), 4, 420)
-        AddSale(Db, 3, Today.AddDays(-8), 50, 9999)
+        AddSale(Db, 3, Today.AddDays(-8), 50, 4321.5)
         Dim Json As String = New JavaScriptSerializer().Serialize(New LogicDashboard With {.LoadChartOnStartupDateRangeIndex = 2, .LoadTableOnStartupDateRangeIndex = 2})
         For Each Flag In Flags
             Dim Parts = Flag.Split(":"c)
@@ -49,7 +49,7 @@ Public Class ReportTests
             Assert.Equal(2, IO.Directory.GetFiles(Reports, "*.html").Length)
             Assert.Contains("> 720</div>", Chart)
             Assert.Contains("> 7</div>", Chart)
-            Assert.DoesNotContain("9999", Chart)
+            Assert.DoesNotContain("4321.5", Chart)
             Assert.Contains("ejPivotGrid", Pivot)
             Assert.Contains("""Amount"":720", Pivot)
         End Using

@@ -231,7 +231,7 @@ jump:
             Temp1 = Len(InputData)
             FRes = Temp1 / 4
             Dim Pos As Short
-            Pos = InStr(1, FRes, ".")
+            Pos = InStr(1, CStr(FRes), ".")
             If Pos = 0 Then
                 En = FRes
                 GoTo J
