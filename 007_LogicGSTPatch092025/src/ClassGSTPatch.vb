@@ -44,9 +44,9 @@ Public Class ClassGSTPatch
         Data.Tables.Add(Table)
     End Sub
 
-    ''' <summary>The numbers of a list such as "185,186".</summary>
+    ''' <summary>The numbers of a list such as "185,186", each once (the wizard's lists repeat a group per tax).</summary>
     Private Shared Function Codes(ByVal List As String) As Object()
-        Return List.Split(","c).Where(Function(c) c.Trim <> "").Select(Function(c) CObj(CInt(c))).ToArray
+        Return List.Split(","c).Where(Function(c) c.Trim <> "").Select(Function(c) CInt(c)).Distinct.Select(Function(c) CObj(c)).ToArray
     End Function
 
     ''' <summary>"@p0, @p1, ..." for the numbers of the list; "NULL" for an empty list.</summary>
