@@ -107,7 +107,7 @@ Public Class dbPage
 
                 DefaultChartStyle.yAxis.TitleFont = New ChartFontStyle
                 DefaultChartStyle.yAxis.TitleFont.Color = "#373a3c"
-                DefaultChartStyle.yAxis.TitleFont.Weight = "#373a3c"
+                DefaultChartStyle.yAxis.TitleFont.Weight = "bold"
 
                 DefaultChartStyle.Legend = New ChartLegendStyles
                 DefaultChartStyle.Legend.Font = New ChartFontStyle
@@ -250,7 +250,7 @@ Public Class dbPage
                 DefaultStatsLabelsStyle.Font.Weight = "bold"
 
                 DefaultStatsLabelsStyle.SubFont = New FontStyle
-                DefaultStatsLabelsStyle.Font.CollorPallet = "#f8d347,#aec785,#a48ad4,#f4baba"
+                DefaultStatsLabelsStyle.SubFont.CollorPallet = "#f8d347,#aec785,#a48ad4,#f4baba"
                 DefaultStatsLabelsStyle.SubFont.Size = "24px"
                 DefaultStatsLabelsStyle.SubFont.Weight = "bold"
                 DefaultStatsLabelsStyle.Background_Temp4 = New BackgroundStyle

@@ -7,18 +7,13 @@ Namespace Logic.NET.UI.Controls
 
     Public Class ucLogicListView
         Inherits ListView
-        Private _UIWrapper As LogicClassControlBase
         Public Sub New(ByVal Container As IContainer)
             Container.Add(Me)
         End Sub
         Public Property AllowSorting As Boolean
         Public Property PropUseLanguage As Boolean
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
@@ -26,7 +21,6 @@ Namespace Logic.NET.UI.Controls
 
     Public Class ucLogicCombo
         Inherits ComboBox
-        Private _UIWrapper As LogicClassControlBase
         Public Sub New(ByVal Container As IContainer)
             Container.Add(Me)
         End Sub
@@ -38,12 +32,8 @@ Namespace Logic.NET.UI.Controls
                 SelectedIndex = value
             End Set
         End Property
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
@@ -58,7 +48,6 @@ Namespace Logic.NET.UI.Controls
         Public Enum ReturnMMYYDateAsEnum
             ReturnMMYYDateAsYYYYMM6
         End Enum
-        Private _UIWrapper As LogicClassControlBase
         Public Property DateCaption As String
         Public Property DateEntryRequired As Boolean
         Public Property DateFormat As DateFormatEnum
@@ -73,12 +62,8 @@ Namespace Logic.NET.UI.Controls
         Public Property SizePercentDateTextBox As Integer
         Public Property TabStopDropDownCalendar As Boolean
         Public Property TrapEnterKey As Boolean
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
@@ -90,7 +75,6 @@ Namespace Logic.NET.UI.Controls
         Public Enum NumFormat
             NumberWithNegative
         End Enum
-        Private _UIWrapper As LogicClassControlBase
         Public Property ActAsTextBox As Boolean
         Public Property AllowDecimal As Boolean
         Public Property DecimalLength As Short
@@ -107,12 +91,8 @@ Namespace Logic.NET.UI.Controls
                 Text = value
             End Set
         End Property
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property

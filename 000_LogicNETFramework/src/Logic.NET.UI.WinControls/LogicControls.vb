@@ -49,16 +49,11 @@ Namespace Logic.NET.UI.WinControls
 
     Public Class ucLogicTableLayoutPanel
         Inherits TableLayoutPanel
-        Private _UIWrapper As LogicClassControlBase
         Public Sub New(ByVal Container As IContainer)
             Container.Add(Me)
         End Sub
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
@@ -66,16 +61,11 @@ Namespace Logic.NET.UI.WinControls
 
     Public Class ucLogicPanel
         Inherits Panel
-        Private _UIWrapper As LogicClassControlBase
         Public Sub New(ByVal Container As IContainer)
             Container.Add(Me)
         End Sub
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
@@ -83,13 +73,8 @@ Namespace Logic.NET.UI.WinControls
 
     Public Class ucLogicLabelSimple
         Inherits Label
-        Private _UIWrapper As LogicClassControlBase
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
@@ -97,13 +82,8 @@ Namespace Logic.NET.UI.WinControls
 
     Public Class ucLogicProgressBar
         Inherits ProgressBar
-        Private _UIWrapper As LogicClassControlBase
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
@@ -111,13 +91,8 @@ Namespace Logic.NET.UI.WinControls
 
     Public Class ucLogicButtonSimple
         Inherits Button
-        Private _UIWrapper As LogicClassControlBase
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
@@ -125,7 +100,6 @@ Namespace Logic.NET.UI.WinControls
 
     Public Class ucLogicTextBox
         Inherits TextBox
-        Private _UIWrapper As LogicClassControlBase
         Public Sub New(ByVal Container As IContainer)
             Container.Add(Me)
         End Sub
@@ -134,12 +108,8 @@ Namespace Logic.NET.UI.WinControls
         Public Property PropBlockCharacters As String
         Public Property PropBlockSpecialChar As Boolean
         Public Property PropUseLanguage As Boolean
-        Public Property UIWrapper As LogicClassControlBase
-            Get
-                Return _UIWrapper
-            End Get
+        Public WriteOnly Property UIWrapper As LogicClassControlBase
             Set(value As LogicClassControlBase)
-                _UIWrapper = value
                 Bind(Me, value)
             End Set
         End Property
