@@ -49,6 +49,7 @@ End Class
 Public Class SettingsTests
 
     Private Function OpenSettings(ByVal Session As ClassGlobalBase) As ClassUIDBSettings
+        Logic.NET.Win.Base.LogicFormWrapper.FormsManager = Nothing ' headless, whatever the shell tests registered
         Dim Settings As New ClassUIDBSettings(Session) With {.PropRptCode = 5}
         Settings.ShowDialog()
         Return Settings

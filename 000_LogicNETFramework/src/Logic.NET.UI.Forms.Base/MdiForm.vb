@@ -19,7 +19,7 @@ Namespace Logic.NET.UI.Forms.Base
         Public Event MenuItemClicked(ByVal Row As DataRowView)
         Public Event MenuLoadComplete()
 
-        Private ReadOnly Menu As New ToolStrip With {.Dock = DockStyle.Left, .LayoutStyle = ToolStripLayoutStyle.VerticalStackWithOverflow, .GripStyle = ToolStripGripStyle.Hidden}
+        Private ReadOnly SideMenu As New ToolStrip With {.Dock = DockStyle.Left, .LayoutStyle = ToolStripLayoutStyle.VerticalStackWithOverflow, .GripStyle = ToolStripGripStyle.Hidden}
         Private ReadOnly MenuTables As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
             {"LA", "Menu_Retails"}, {"LPH", "Menu_Ph"}, {"LFMCG", "Menu_Fmcg"}, {"LT", "Menu_Trade"}, {"LPOS", "Menu_POS"}, {"LACCT", "Menu_LAcct"}}
 
@@ -32,7 +32,7 @@ Namespace Logic.NET.UI.Forms.Base
             IsMdiContainer = True
             WindowState = FormWindowState.Maximized
             Size = New Size(1200, 800)
-            Controls.Add(Menu)
+            Controls.Add(SideMenu)
         End Sub
 
         ''' <summary>The package's report entries, one row per report: Rpt_Name, Rpt_Code, Class_Name.</summary>
@@ -56,7 +56,7 @@ Namespace Logic.NET.UI.Forms.Base
             MyBase.OnLoad(e)
             For Each Row As DataRowView In GetMenuRows().DefaultView
                 Dim Entry As DataRowView = Row
-                Menu.Items.Add(New ToolStripButton(CStr(Row("Rpt_Name")), Nothing, Sub() RaiseEvent MenuItemClicked(Entry)))
+                SideMenu.Items.Add(New ToolStripButton(CStr(Row("Rpt_Name")), Nothing, Sub() RaiseEvent MenuItemClicked(Entry)))
             Next
             RaiseEvent MenuLoadComplete()
         End Sub

@@ -114,8 +114,9 @@ Namespace Logic.NET.Win.Base
         Public Sub SuspendLayout()
         End Sub
 
+        ''' <summary>Lets the bound form repaint while work runs; headless there is nothing to pump.</summary>
         Public Sub DoEvents()
-            Application.DoEvents()
+            If UIForm IsNot Nothing Then Application.DoEvents()
         End Sub
 
         ''' <summary>The error in a message box over the form; headless, on the error output.</summary>
