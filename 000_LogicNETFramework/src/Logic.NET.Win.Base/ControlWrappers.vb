@@ -4,7 +4,7 @@ Namespace Logic.NET.Win.Base
 
     ''' <summary>
     ''' The UI-less state of one control. Every change of a bound property raises PropertyChanged
-    ''' (and VisibleChanged/EnabledChanged/TextChanged), so a real control bound to it follows it.
+    ''' (and VisibleChanged/EnabledChanged), so a real control bound to it follows it.
     ''' </summary>
     Public Class LogicClassControlBase
         Private ReadOnly Values As New Dictionary(Of String, Object)
@@ -12,7 +12,6 @@ Namespace Logic.NET.Win.Base
         Public Event PropertyChanged(ByVal Sender As Object, ByVal PropertyName As String)
         Public Event VisibleChanged(ByVal Sender As Object, ByVal e As EventArgs)
         Public Event EnabledChanged(ByVal Sender As Object, ByVal e As EventArgs)
-        Public Event TextChanged(ByVal Sender As Object, ByVal e As EventArgs)
         Public Event FocusRequested(ByVal Sender As Object, ByVal e As EventArgs)
 
         Public Sub New()
@@ -40,7 +39,6 @@ Namespace Logic.NET.Win.Base
             Select Case Name
                 Case "Visible" : RaiseEvent VisibleChanged(Me, EventArgs.Empty)
                 Case "Enabled" : RaiseEvent EnabledChanged(Me, EventArgs.Empty)
-                Case "Text" : RaiseEvent TextChanged(Me, EventArgs.Empty)
             End Select
         End Sub
 
@@ -169,7 +167,6 @@ Namespace Logic.NET.Win.Base
 
     Public Class ClassLogicCheckBoxWrapper
         Inherits LogicClassControlBase
-        Public Event CheckedChanged(ByVal Sender As Object, ByVal e As EventArgs)
         Public Sub New(ByVal Owner As LogicFormWrapper)
             MyBase.New(Owner)
         End Sub
@@ -178,9 +175,7 @@ Namespace Logic.NET.Win.Base
                 Return CBool(GetValue("Checked", False))
             End Get
             Set(value As Boolean)
-                If value = Checked Then Exit Property
                 SetValue("Checked", value)
-                RaiseEvent CheckedChanged(Me, EventArgs.Empty)
             End Set
         End Property
     End Class
@@ -188,11 +183,7 @@ Namespace Logic.NET.Win.Base
     ''' <summary>A list of items that tells its owner when it changes.</summary>
     Public Class LogicItemCollection
         Inherits ObjectModel.Collection(Of Object)
-        Private ReadOnly Owner As LogicClassControlBase
         Friend Event Changed()
-        Friend Sub New(ByVal Owner As LogicClassControlBase)
-            Me.Owner = Owner
-        End Sub
         Public Sub AddRange(ByVal Values As Object())
             For Each Value In Values
                 Add(Value)
@@ -225,7 +216,7 @@ Namespace Logic.NET.Win.Base
 
         Public Sub New(ByVal Owner As LogicFormWrapper)
             MyBase.New(Owner)
-            Items = New LogicItemCollection(Me)
+            Items = New LogicItemCollection
             AddHandler Items.Changed, Sub() OnPropertyChanged("Items")
         End Sub
 
@@ -281,7 +272,7 @@ Namespace Logic.NET.Win.Base
 
         Public Sub New(ByVal Owner As LogicFormWrapper)
             MyBase.New(Owner)
-            Items = New LogicItemCollection(Me)
+            Items = New LogicItemCollection
             AddHandler Items.Changed, Sub()
                                           While Checks.Count < Items.Count : Checks.Add(False) : End While
                                           If Checks.Count > Items.Count Then Checks.RemoveRange(Items.Count, Checks.Count - Items.Count)
@@ -319,7 +310,7 @@ Namespace Logic.NET.Win.Base
         Public ReadOnly Property Items As LogicItemCollection
         Public Sub New(ByVal Owner As LogicFormWrapper)
             MyBase.New(Owner)
-            Items = New LogicItemCollection(Me)
+            Items = New LogicItemCollection
             AddHandler Items.Changed, Sub() OnPropertyChanged("Items")
         End Sub
     End Class
