@@ -58,18 +58,21 @@ Public Class GSTPatchTests
         Call New ClassGSTPatch().CreatePatchDataSet("11,12", 2, "185")
         IO.File.Copy(ClassGSTPatch.PatchFile, ClassGSTPatch.PatchFile & ".keep", True)
         CustomerCompany()
+        Dim Db = SharedMethods.DbLogicDb
+        Exec(Db, "INSERT INTO Group_Mst (group_code, group_name, level_h, level_v) VALUES (2, 'GST 5%', 1, 1)", "INSERT INTO Group_Taxes (Group_Code, Tax_Reg_Code, Tax_Rate, Act_Code) VALUES (2, 1, 6, 0)")
         IO.File.Copy(ClassGSTPatch.PatchFile & ".keep", ClassGSTPatch.PatchFile, True)
         Dim Patch As New ClassGSTPatch With {.VarCGSTSGSTCode = 3, .VarIGSTCode = 4, .VarCGSTSGSTCode_Incl = 1, .VarIGSTCode_Incl = 2}
         Assert.True(Patch.GetGSTPatchFile)
         Assert.False(Patch.CheckIfPatchComplete(New Text.StringBuilder))
         Patch.SaveGSTTaxGroups(5, "20,21,22,23")
-        Dim Db = SharedMethods.DbLogicDb
+        Assert.Equal("1 1 6", Db.ExecuteQuery("SELECT GM.level_h, GT.Tax_Reg_Code, GT.Tax_Rate FROM Group_Mst As GM, Group_Taxes As GT WHERE GM.group_code = GT.Group_Code AND GM.group_code = 2").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).Single)
         Dim Taxes = Db.ExecuteQuery("SELECT GM.group_name, GM.level_h, GT.Tax_Reg_Code, GT.Tax_Rate, AC.act_name FROM Group_Mst As GM, Group_Taxes As GT, Accounts As AC WHERE GM.group_code = GT.Group_Code AND GT.Act_Code = AC.act_code AND GM.group_name = 'GST 18%' ORDER BY GT.Tax_Reg_Code")
         Assert.Equal({"3 5 CGST Output", "4 10 IGST Output"}, Taxes.Rows.Cast(Of DataRow).Select(Function(r) r("Tax_Reg_Code") & " " & r("Tax_Rate") & " " & r("act_name")).ToArray)
         Assert.All(Taxes.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(5.0, CDbl(r("level_h"))))
         Assert.Equal("GST Invoice", Db.ExecuteScaler("SELECT Rpt_Name FROM Rpt_Cfg WHERE Rpt_Code = 185"))
         Dim Sb As New Text.StringBuilder
         Assert.True(Patch.CheckIfPatchComplete(Sb))
+        Assert.Contains("GST 5% (Item Group Level 5)", Sb.ToString)
         Assert.Contains("GST APPAREL (Item Group Level 5)", Sb.ToString)
         Assert.Contains("REFRESH-SL-TAXES|1", CStr(SharedMethods.DbCompanyInfo.ExecuteScaler("SELECT Setting FROM Global_Setting WHERE Setting_Type = 'GEN'")))
     End Sub

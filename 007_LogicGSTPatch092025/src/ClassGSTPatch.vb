@@ -19,6 +19,8 @@ Public Class ClassGSTPatch
 
     Private Shared ReadOnly GSTGroupNames As String() = {"GST 5%", "GST 18%", "GST 40%", "GST APPAREL"}
     Private Patch As DataSet
+    ''' <summary>The level SaveGSTTaxGroups last saved the GST groups at.</summary>
+    Private SavedLevel As Short
 
     ''' <summary>The patch file, in the install folder.</summary>
     Public Shared ReadOnly Property PatchFile As String
@@ -118,10 +120,10 @@ Public Class ClassGSTPatch
     End Function
 
     ''' <summary>
-    ''' Creates the patch's groups of the list (patch codes) at the level, or moves the ones this
-    ''' company has by name there, with the patch's taxes on the chosen regions and the patch's tax
-    ''' accounts (found by name, else added); the patch's print configurations replace this
-    ''' company's of the same codes.
+    ''' Creates the patch's groups of the list (patch codes) at the level, or takes the ones this
+    ''' company has by name at that level, with the patch's taxes on the chosen regions and the
+    ''' patch's tax accounts (found by name, else added); groups of other levels stay as they are.
+    ''' The patch's print configurations replace this company's of the same codes.
     ''' </summary>
     Public Sub SaveGSTTaxGroups(ByVal ParaGroupLevel As Short, ByVal ParaGroupCodes As String)
         Dim Regions As New Dictionary(Of String, Integer) From {{"CGST/SGST", VarCGSTSGSTCode}, {"IGST", VarIGSTCode}, {"CGST/SGST (INCL)", VarCGSTSGSTCode_Incl}, {"IGST (INCL)", VarIGSTCode_Incl}}
@@ -129,12 +131,10 @@ Public Class ClassGSTPatch
             DbLogicDb.BeginTransaction()
             For Each PatchCode In Codes(ParaGroupCodes)
                 Dim Name As String = Patch.Tables("Group_Mst").Select("Group_Code = " & PatchCode)(0)("Group_Name")
-                Dim GroupCode As Integer = CInt(Val(DbLogicDb.ExecuteScaler("SELECT group_code FROM Group_Mst WHERE group_name = @p0", Name) & ""))
+                Dim GroupCode As Integer = CInt(Val(DbLogicDb.ExecuteScaler("SELECT group_code FROM Group_Mst WHERE group_name = @p0 AND level_h = @p1 AND level_v = 1", Name, ParaGroupLevel) & ""))
                 If GroupCode = 0 Then
                     GroupCode = NextCode("Group_Mst", "group_code")
                     DbLogicDb.ExecuteNonQuery("INSERT INTO Group_Mst (group_code, group_name, H_Grp_Code, level_h, level_v) VALUES (@p0, @p1, 0, @p2, 1)", GroupCode, Name, ParaGroupLevel)
-                Else
-                    DbLogicDb.ExecuteNonQuery("UPDATE Group_Mst SET level_h = @p0, level_v = 1 WHERE group_code = @p1", ParaGroupLevel, GroupCode)
                 End If
                 DbLogicDb.ExecuteNonQuery("DELETE FROM Group_Taxes WHERE Group_Code = @p0", GroupCode)
                 For Each Tax As DataRow In Patch.Tables("Group_Taxes").Select("Group_Code = " & PatchCode)
@@ -148,6 +148,7 @@ Public Class ClassGSTPatch
                 DbLogicDb.ExecuteNonQuery("INSERT INTO Rpt_Cfg (Rpt_Code, Rpt_Name, Rpt_Category, General_1, Number) VALUES (@p0, @p1, @p2, @p3, @p4)", Cfg("Rpt_Code"), Cfg("Rpt_Name"), Cfg("Rpt_Category"), Cfg("General_1"), Cfg("Number"))
             Next
             DbLogicDb.CommitTransaction()
+            SavedLevel = ParaGroupLevel
             Call New ClassUpdateAdminSettings().UpdateAdminGSTSettings()
             RaiseEvent ShowMessage("GST Tax Groups Updated At Level " & ParaGroupLevel)
         Catch ex As Exception
@@ -197,7 +198,7 @@ Public Class ClassGSTPatch
         End Try
     End Function
 
-    ''' <summary>True when each GST group has its taxes; Sb gets each group and its level.</summary>
+    ''' <summary>True when each GST group has its taxes; Sb gets each group and its level (the saved one where it stands at several).</summary>
     Public Function CheckIfPatchComplete(ByVal Sb As System.Text.StringBuilder) As Boolean
         Dim Complete As Boolean = True
         For Each Name In GSTGroupNames
@@ -205,7 +206,8 @@ Public Class ClassGSTPatch
             If Levels.Rows.Count = 0 Then
                 Complete = False
             Else
-                Sb.AppendLine(Name & " (Item Group Level " & Levels.Rows(0)("Level_h") & ")")
+                Dim Level As Object = If(Levels.Select("Level_h = " & SavedLevel).Length > 0, SavedLevel, Levels.Rows(0)("Level_h"))
+                Sb.AppendLine(Name & " (Item Group Level " & Level & ")")
             End If
         Next
         Return Complete
