@@ -115,11 +115,15 @@ Public Class FormTests
             Dim Menu As DataTable = CType(Shell.GetType.GetMethod("GetMenuRows").Invoke(Shell, Nothing), DataTable)
             Assert.Equal({"Sales Lines", "Sales by Payment Mode"}, Menu.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Rpt_Name"))).ToArray)
             Dashboard.RunProgram("NoSuchReport", 101)
-            Menu.Rows(0)("Class_Name") = DBNull.Value
-            CallPrivate(Dashboard, "MenuClickHandler", Menu.DefaultView(0))
-            Assert.Empty(Shell.MdiChildren.OfType(Of FrmDBViewer))
+            Menu.Rows(1)("Class_Name") = DBNull.Value
             CallPrivate(Dashboard, "MenuClickHandler", Menu.DefaultView(1))
-            Assert.Single(Shell.MdiChildren.OfType(Of FrmDBViewer))
+            Assert.Empty(Shell.MdiChildren.OfType(Of FrmDBViewer))
+            CallPrivate(Dashboard, "MenuClickHandler", Menu.DefaultView(0))
+            Dim Viewer As FrmDBViewer = Shell.MdiChildren.OfType(Of FrmDBViewer).Single
+            Dim AllBranches As ToolStripItem = CType(Member(Viewer, "ToolStripMain"), ToolStrip).Items("ALLBRANCHES")
+            Assert.Equal("All Branches", AllBranches.Text)
+            AllBranches.PerformClick()
+            Assert.Equal("Lines of every branch", CType(Member(Viewer, "ClsUIDBViewer"), ClassUIDBViewer).PropClass.Properties.StatusStr)
             Dashboard.MdiClose()
         End Using
     End Sub

@@ -25,8 +25,9 @@ Public MustInherit Class ClassReportBase
         End Get
     End Property
 
+    ''' <summary>Sends the buttons with an empty entry last: the viewer reads all but the last entry.</summary>
     Public Sub UpdateToolBar() Implements ILogicReport.UpdateToolBar
-        Properties.CommonRep.RaiseUpdateRepFormToolBar(ToolBarButtons)
+        Properties.CommonRep.RaiseUpdateRepFormToolBar(ToolBarButtons.Concat({""}).ToArray)
     End Sub
 
     Public Overridable Sub ReportToolBarButtonClicked(ByVal ButtonName As String) Implements ILogicReport.ReportToolBarButtonClicked

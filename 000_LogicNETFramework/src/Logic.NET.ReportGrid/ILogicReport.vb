@@ -3,7 +3,7 @@ Namespace Logic.NET.ReportGrid
     ''' <summary>A report class: its settings and rows, and its own toolbar buttons.</summary>
     Public Interface ILogicReport
         ReadOnly Property Properties As ClassReportProperties
-        ''' <summary>Sends the report's toolbar buttons ("id|text", or "dropId|dropText|id|text") through Properties.CommonRep.</summary>
+        ''' <summary>Sends the report's toolbar buttons ("id|text", or "dropId|dropText|id|text") through Properties.CommonRep, with an empty entry last, which the viewer does not read.</summary>
         Sub UpdateToolBar()
         Sub ReportToolBarButtonClicked(ByVal ButtonName As String)
         ''' <summary>The report's rows for Properties.StartDate to Properties.EndDate.</summary>
