@@ -124,6 +124,13 @@ Public Class FormTests
             Assert.Equal("All Branches", AllBranches.Text)
             AllBranches.PerformClick()
             Assert.Equal("Lines of every branch", CType(Member(Viewer, "ClsUIDBViewer"), ClassUIDBViewer).PropClass.Properties.StatusStr)
+            Using Closer As New Timer With {.Interval = 100}
+                AddHandler Closer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name.Contains("MessageBox")).ToList.ForEach(Sub(Box) Box.Close())
+                Closer.Start()
+                Dim Create As ToolStripItem = CType(Member(Viewer, "ToolStripMain"), ToolStrip).Items("BtnCreate")
+                Create.PerformClick() ' no dates: the error message, closed by the timer
+                Assert.True(Create.Enabled)
+            End Using
             Dashboard.MdiClose()
         End Using
     End Sub

@@ -72,6 +72,7 @@ Namespace Logic.NET.UI.Wrapper.Reports.Viewer
                 End With
                 RaiseEvent ViewReportEventHandler()
             Catch ex As Exception
+                BtnCreate.Enabled = True ' before the message: the viewer copies the button's state while a message is up
                 DisplayError(ex)
             Finally
                 pb1.Visible = False
