@@ -83,7 +83,7 @@ Module ModMain
                 End If
             End If
         Catch ex As Exception
-
+            HasError = False
         End Try
 
         Try
@@ -95,7 +95,7 @@ Module ModMain
                 End If
             End If
         Catch ex As Exception
-
+            HasError = False
         End Try
 
         Try
@@ -108,7 +108,7 @@ Module ModMain
                 End If
             End If
         Catch ex As Exception
-
+            HasError = False
         End Try
 
         Try
@@ -121,7 +121,7 @@ Module ModMain
                 End If
             End If
         Catch ex As Exception
-
+            HasError = False
         End Try
 
 
