@@ -43,7 +43,7 @@ Public Class ReportFilterInfo
         If Conn.IsSqlDatabase() Then
             Return "CONVERT(DATETIME," & Value & ",103)"
         Else
-            Return "CDATE('" & Value & "')"
+            Return "CDATE(" & Value & ")"
         End If
 
 
@@ -94,13 +94,13 @@ Public Class ReportFilterInfo
                             FilterQuery.Append(Me.Field.ToString & " Between " & ParseToDate(conn, P1.ParameterName) & " AND " & ParseToDate(conn, P2.ParameterName))
 
                         Case FilterCriteria.Contains
-                            FilterQuery.Append(Me.Field.ToString & " Like %" & ParseToDate(conn, P1.ParameterName) & "% ")
+                            FilterQuery.Append(Me.Field.ToString & " Like '%' + " & P1.ParameterName & " + '%' ")
 
                         Case FilterCriteria.StartsWith
-                            FilterQuery.Append(Me.Field.ToString & " Like " & ParseToDate(conn, P1.ParameterName) & "% ")
+                            FilterQuery.Append(Me.Field.ToString & " Like " & P1.ParameterName & " + '%' ")
 
                         Case FilterCriteria.EndsWith
-                            FilterQuery.Append(Me.Field.ToString & " Like %" & ParseToDate(conn, P1.ParameterName) & " ")
+                            FilterQuery.Append(Me.Field.ToString & " Like '%' + " & P1.ParameterName & " ")
 
                         Case Else
                             Throw New WarningException("Criteria '" & Criteria.ToString() & "' is not valid for date field")
@@ -156,13 +156,13 @@ Public Class ReportFilterInfo
                             FilterQuery.Append(Me.Field.ToString & " Between " & P1.ParameterName & " AND " & P2.ParameterName)
 
                         Case FilterCriteria.Contains
-                            FilterQuery.Append(Me.Field.ToString & " Like %" & P1.ParameterName & "% ")
+                            FilterQuery.Append(Me.Field.ToString & " Like '%' + " & P1.ParameterName & " + '%' ")
 
                         Case FilterCriteria.StartsWith
-                            FilterQuery.Append(Me.Field.ToString & " Like " & P1.ParameterName & "% ")
+                            FilterQuery.Append(Me.Field.ToString & " Like " & P1.ParameterName & " + '%' ")
 
                         Case FilterCriteria.EndsWith
-                            FilterQuery.Append(Me.Field.ToString & " Like %" & P1.ParameterName & " ")
+                            FilterQuery.Append(Me.Field.ToString & " Like '%' + " & P1.ParameterName & " ")
 
                         Case FilterCriteria.In
                             FilterQuery.Append(Me.Field.ToString & " IN(" & Value1 & ") ")
@@ -192,13 +192,13 @@ Public Class ReportFilterInfo
                         FilterQuery.Append(Me.Field.ToString & " <= " & Me.Field2.ToString() & "  ")
 
                     Case FilterCriteria.Contains
-                        FilterQuery.Append(Me.Field.ToString & " Like %" & Me.Field2.ToString() & "% ")
+                        FilterQuery.Append(Me.Field.ToString & " Like '%' + " & Me.Field2.ToString() & " + '%' ")
 
                     Case FilterCriteria.StartsWith
-                        FilterQuery.Append(Me.Field.ToString & " Like " & Me.Field2.ToString() & "% ")
+                        FilterQuery.Append(Me.Field.ToString & " Like " & Me.Field2.ToString() & " + '%' ")
 
                     Case FilterCriteria.EndsWith
-                        FilterQuery.Append(Me.Field.ToString & " Like %" & Me.Field2.ToString() & " ")
+                        FilterQuery.Append(Me.Field.ToString & " Like '%' + " & Me.Field2.ToString() & " ")
 
                     Case FilterCriteria.In
                         FilterQuery.Append(Me.Field.ToString & " IN(" & Me.Field2.ToString() & ") ")
