@@ -175,9 +175,9 @@ Public Class ClassSalesDataAccess
             ''FILTERS
             ''*******
 
-            .AddFilter(HD.Deleted, FilterCriteria.Equals, ShowCancelBillAlso)
-            ' Deleted is compared to the flag value itself, on bills above and on lines here.
-            .AddFilter(Txn.Deleted, FilterCriteria.Equals, ShowCancelItemsAlso)
+            If Not ShowCancelBillAlso Then .AddFilter(HD.Deleted, FilterCriteria.Equals, False)
+            ' Deleted rows are excluded unless the matching flag is set, on bills above and on lines here.
+            If Not ShowCancelItemsAlso Then .AddFilter(Txn.Deleted, FilterCriteria.Equals, False)
 
 
             ' LotType.All has no case, so no lot condition is applied.
