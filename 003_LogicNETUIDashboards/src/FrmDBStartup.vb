@@ -53,11 +53,15 @@ Public Class FrmDBStartup
 
                                                     ' A supplied table names the files to open;
                                                     ' otherwise the startup list is fetched.
-                                                    If Not DtData Is Nothing Then
-                                                        clsLoadOnStartup.GetDBFiles(DtData)
-                                                    Else
-                                                        clsLoadOnStartup.GetObjectsToLoadOnStartup()
-                                                    End If
+                                                    Try
+                                                        If Not DtData Is Nothing Then
+                                                            clsLoadOnStartup.GetDBFiles(DtData)
+                                                        Else
+                                                            clsLoadOnStartup.GetObjectsToLoadOnStartup()
+                                                        End If
+                                                    Catch exThread As Exception
+                                                        Invoke(New Action(Sub() SharedMethods.DisplayError(exThread)))
+                                                    End Try
 
                                                 End Sub)
 
@@ -142,6 +146,7 @@ NextLine:
             Next
 
         Catch ex As Exception
+            SharedMethods.DisplayError(ex)
         End Try
 
     End Sub
