@@ -25,8 +25,9 @@ Public Class dbViewer
         End If
 
         VarFileName = FileName
-        ' The previous browser control is removed, and the loading panel is re-added so it covers
+        ' The previous browser control is disposed and removed, and the loading panel is re-added so it covers
         ' the panel until a frame loads.
+        If ChromeBrowser IsNot Nothing Then ChromeBrowser.Dispose()
         pnlBrowser.Controls.Clear()
         pnlBrowser.Controls.Add(pnlLoading)
         SetLoadingPanel()
@@ -77,6 +78,9 @@ Public Class dbViewer
     ''' CefSharp raises this for every frame, on its own thread rather than the UI thread.
     ''' </summary>
     Private Sub ChromeBrowser_FrameLoadEnd(sender As Object, e As CefSharp.FrameLoadEndEventArgs) Handles ChromeBrowser.FrameLoadEnd
+        If SharedMethods.ClsLOGICGlobal.ClsRDPUserSettings.SystemUnderRDPMode Then
+            e.Frame.ExecuteJavaScriptAsync("document.addEventListener('contextmenu', function (ev) { ev.preventDefault(); });")
+        End If
         ShowDB()
         If VarLoad Then
 
