@@ -1,4 +1,5 @@
 Imports System.Windows.Forms
+Imports CefSharp
 Imports CefSharp.WinForms
 
 Public Class frmDbHelp
@@ -26,6 +27,12 @@ Public Class frmDbHelp
             ChromeBrowser.Visible = True
         End If
 
+    End Sub
+
+    Private Sub ChromeBrowser_FrameLoadEnd(sender As Object, e As FrameLoadEndEventArgs) Handles ChromeBrowser.FrameLoadEnd
+        If [Shared].SharedMethods.ClsLOGICGlobal.ClsRDPUserSettings.SystemUnderRDPMode Then
+            e.Frame.ExecuteJavaScriptAsync("document.addEventListener('contextmenu', function (ev) { ev.preventDefault(); });")
+        End If
     End Sub
 
 End Class
