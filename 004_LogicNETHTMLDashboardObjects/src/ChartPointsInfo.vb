@@ -54,7 +54,7 @@ Public Class ChartPointsInfo
 
 
             If DicPoints.ContainsKey(Series) = False Then
-                DicPoints.Add(Series, New Dictionary(Of String, Double))
+                DicPoints.Add(Series, New Dictionary(Of String, Double)(StringComparer.CurrentCultureIgnoreCase))
                 ' Display text starts out as the series name.
                 _SeriesInfo.Add(Series, New DataInfo With {.FieldName = Series,
                                                            .Text = Series})
