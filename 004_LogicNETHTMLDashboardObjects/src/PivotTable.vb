@@ -87,7 +87,7 @@ Imports System.Text
         MaxValue = Consolidator.Points.MaxValue
         Dim sb As StringBuilder = New StringBuilder()
         If PivotTableAdv Then
-            sb.AppendLine("var pivot = new dhx.Pivot(document.body, {")
+            sb.AppendLine("var pivot = new dhx.Pivot(document.getElementById(""" & Me._ID & """), {")
             sb.AppendLine(GetDataArrays())
             sb.AppendLine("});")
         Else
@@ -95,7 +95,8 @@ Imports System.Text
             sb.AppendLine("var numberFormat = $.pivotUtilities.numberFormat;")
             sb.AppendLine("var intFormat = numberFormat({digitsAfterDecimal: 2});")
             sb.AppendLine("$(""#" & Me._ID & """).pivot(")
-            GetDataArrays()
+            sb.AppendLine(GetDataArrays())
+            sb.AppendLine(");")
         End If
         Return sb.ToString
     End Function
@@ -163,9 +164,27 @@ Imports System.Text
             SBAll.AppendLine("]")
             Return SBAll.ToString()
         Else
-
+            Dim Keys = dicCols.Values.ToList()
+            For Each key In dic.Values
+                If strvalues.Length > 0 Then strvalues.Append(",")
+                strvalues.Append(JsString(key))
+            Next
+            For n As Integer = 0 To Keys.Count - 1
+                If n < Keys.Count - 1 Then
+                    If strrows.Length > 0 Then strrows.Append(",")
+                    strrows.Append(JsString(Keys(n)))
+                Else
+                    strcolumns.Append(JsString(Keys(n)))
+                End If
+            Next
+            SBAll.AppendLine(GetJson(DataSource) & ", {")
+            SBAll.AppendLine("rows: [" & strrows.ToString() & "],")
+            SBAll.AppendLine("cols: [" & strcolumns.ToString() & "],")
+            SBAll.AppendLine("aggregator: sum(intFormat)([" & strvalues.ToString() & "])")
+            SBAll.AppendLine("}")
+            Return SBAll.ToString()
         End If
-        ' In the non-advanced mode no data arrays are built.
+        ' Not reached; both modes return above.
         Return Nothing
     End Function
 
