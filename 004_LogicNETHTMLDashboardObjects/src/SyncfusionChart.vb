@@ -274,6 +274,7 @@ Public Class SyncfusionChart
         ' Consolidation must come before GetDataArrays, which reads Consolidator.Points and
         ' Consolidator.SeriesTypes.
         Consolidator.Consolidate(DataSource)
+        LstAxes.Clear()
         Dim DataArrays As String = GetDataArrays()
         Return DataArrays
     End Function
@@ -305,7 +306,7 @@ Public Class SyncfusionChart
                 If Val(DataPoint.Value) < 0R Then VarAxisType = "double"
                 ' Values are rounded to 2 decimals, so 12.3456 is written as y:12.35. Category
                 ' keys are escaped because they go inside double quotes.
-                SinglePoint.AppendLine("{x: """ & EncodeJsString(DataPoint.Key) & """, y:" & Math.Round(DataPoint.Value, 2) & "}")
+                SinglePoint.AppendLine("{x: """ & EncodeJsString(DataPoint.Key) & """, y:" & Math.Round(DataPoint.Value, 2).ToString(System.Globalization.CultureInfo.InvariantCulture) & "}")
 
                 If Len(DataPoint.Key) > 8 Then
                 End If
