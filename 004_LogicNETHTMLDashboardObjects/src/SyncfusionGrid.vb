@@ -145,7 +145,7 @@ Public Class SyncfusionGrid
             End If
             ' Header text is the column name with underscores shown as spaces. For example,
             ' Order_Date becomes "Order Date".
-            sb.AppendLine("{field: '" & oCol.ToString & "' ,headerText: '" & Replace(oCol.ToString(), "_", " ") & "' }")
+            sb.AppendLine("{field: " & New JavaScriptSerializer().Serialize(oCol.ToString) & " ,headerText: " & New JavaScriptSerializer().Serialize(Replace(oCol.ToString(), "_", " ")) & " }")
         Next
         Return sb.ToString()
     End Function
