@@ -120,7 +120,7 @@ Public Class SyncfusionPivotChart
                 sb.AppendLine(Style.Background.ToString & " ")
                 sb.AppendLine("},")
             Else
-                If BaseChart.DashboardPage IsNot Nothing Then
+                If BaseChart IsNot Nothing AndAlso BaseChart.DashboardPage IsNot Nothing Then
                     If Trim(BaseChart.DashboardPage.ChartBackground) <> "" Then
                         sb.AppendLine("chartArea:")
                         sb.AppendLine("{")
@@ -161,7 +161,7 @@ Public Class SyncfusionPivotChart
         If Trim(Style.ColorPallet) <> "" Then
             Return " palette: [ " & Style.ColorPallet & "], "
         Else
-            If Trim(BaseChart.ChartTheme & "") <> "" Then
+            If BaseChart IsNot Nothing AndAlso Trim(BaseChart.ChartTheme & "") <> "" Then
                 Return " theme : '" & BaseChart.ChartTheme & "' ,"
             Else
                 Return " palette: [ ""#093"",""#f90"",""#e94648"",""#69d2e7"",""#6a4a82"",""#f6b63f"",""#e27f2e"",""#c5c249"",""#cc99ff"",""#005276"",""#6699ff"",""#c39"",""#f06"",""#8bc652"",""#6fabb0""], "
@@ -181,12 +181,12 @@ Public Class SyncfusionPivotChart
         End If
 
         sb.AppendLine("    title: { ")
-        If Style.yAxis.TitleFontStr <> "" Then
-            sb.AppendLine(Style.yAxis.TitleFontStr & ",")
+        If Style.xAxis.TitleFontStr <> "" Then
+            sb.AppendLine(Style.xAxis.TitleFontStr & ",")
         End If
         ' The title is placed between double quotes without escaping, so it must not contain a
         ' double quote.
-        sb.AppendLine("    text: """ & BaseChart.xAxisTitle & """ ")
+        sb.AppendLine("    text: """ & If(BaseChart Is Nothing, "", BaseChart.xAxisTitle) & """ ")
 
         sb.AppendLine("    }")
 
@@ -210,7 +210,7 @@ Public Class SyncfusionPivotChart
         If Style.yAxis.TitleFontStr <> "" Then
             sb.AppendLine(Style.yAxis.TitleFontStr & ",")
         End If
-        sb.AppendLine("    text: """ & BaseChart.yAxisTitle & """ ")
+        sb.AppendLine("    text: """ & If(BaseChart Is Nothing, "", BaseChart.yAxisTitle) & """ ")
 
         sb.AppendLine("    }")
 
@@ -230,7 +230,7 @@ Public Class SyncfusionPivotChart
 
     ''' <summary>
     ''' The returned text becomes a member name on ej.PivotChart.ChartTypes, so its spelling must
-    ''' match that member. SemiPie shares "pie", and any unlisted value falls back to "column".
+    ''' match that member. SemiPie shares "Pie", and any unlisted value falls back to "Column".
     ''' </summary>
     Private Function GetChartType(SeriesType As dbChartBase.dbPivotChartType) As String
         Select Case SeriesType
@@ -243,51 +243,51 @@ Public Class SyncfusionPivotChart
             Case dbChartBase.dbPivotChartType.Pie
                 Return "Pie"
             Case dbChartBase.dbPivotChartType.bar
-                Return "bar"
+                Return "Bar"
             Case dbChartBase.dbPivotChartType.doughnut
-                Return "doughnut"
+                Return "Doughnut"
             Case dbChartBase.dbPivotChartType.SemiPie
-                Return "pie"
+                Return "Pie"
             Case dbChartBase.dbPivotChartType.pyramid
-                Return "pyramid"
+                Return "Pyramid"
             Case dbChartBase.dbPivotChartType.funnel
-                Return "funnel"
+                Return "Funnel"
             Case dbChartBase.dbPivotChartType.bubble
-                Return "bubble"
+                Return "Bubble"
             Case dbChartBase.dbPivotChartType.scatter
-                Return "scatter"
+                Return "Scatter"
             Case dbChartBase.dbPivotChartType.stackingColumn
-                Return "stackingColumn"
+                Return "StackingColumn"
             Case dbChartBase.dbPivotChartType.stackingBar
-                Return "stackingBar"
+                Return "StackingBar"
 
             Case dbChartBase.dbPivotChartType.stepline
-                Return "stepline"
+                Return "StepLine"
             Case dbChartBase.dbPivotChartType.spline
-                Return "spline"
+                Return "Spline"
             Case dbChartBase.dbPivotChartType.stepArea
-                Return "stepArea"
+                Return "StepArea"
             Case dbChartBase.dbPivotChartType.splineArea
-                Return "splineArea"
+                Return "SplineArea"
             Case dbChartBase.dbPivotChartType.stackingArea
-                Return "stackingArea"
+                Return "StackingArea"
             Case dbChartBase.dbPivotChartType.stackingArea100
-                Return "stackingArea100"
+                Return "StackingArea100"
             Case dbChartBase.dbPivotChartType.stackingSplineArea
-                Return "stackingSplineArea"
+                Return "StackingSplineArea"
             Case dbChartBase.dbPivotChartType.stackingSplineArea100
-                Return "stackingSplineArea100"
+                Return "StackingSplineArea100"
 
 
             Case dbChartBase.dbPivotChartType.hiloopenclose
-                Return "hiloopenclose"
+                Return "Hiloopenclose"
             Case dbChartBase.dbPivotChartType.candle
-                Return "candle"
+                Return "Candle"
             Case dbChartBase.dbPivotChartType.polar
-                Return "polar"
+                Return "Polar"
         End Select
 
-        Return "column"
+        Return "Column"
     End Function
 
     Private TempSeriesType As New List(Of dbChart.SeriesType)
@@ -349,7 +349,7 @@ Public Class SyncfusionPivotChart
         sbDataArrays.AppendLine("data: pivotData,")
 
         ' Only the first numeric column becomes the measure, because of the Exit For. Its name is
-        ' reused as the Y-axis title further down. With no numeric column, values stays empty and
+        ' kept in MeasureCaption. With no numeric column, values stays empty and
         ' MeasureCaption stays "".
         For Each MyKey As String In dicNumberColumns.Values
             If sbMeasures.Length > 0 Then
@@ -396,7 +396,6 @@ Public Class SyncfusionPivotChart
         sb.AppendLine("                                    enableAnimation: true,")
         sb.AppendLine("                                    type: ej.PivotChart.ChartTypes." & GetChartType(PivotChartType) & ", tooltip:  { visible: true }")
         sb.AppendLine("                                },")
-        sb.AppendLine("                                primaryYAxis: { title: { text: """ & MeasureCaption & """ } },")
         sb.AppendLine("                                load: ""loadTheme"",")
 
         sb.AppendLine("enableMultiLevelLabels: false ,")
@@ -404,7 +403,7 @@ Public Class SyncfusionPivotChart
         sb.AppendLine(" legend:")
         sb.AppendLine("{")
         ' The legend is hidden only when LegendPosition is None. Every other value shows it.
-        sb.AppendLine("   visible: " & If(BaseChart.LegendPosition = enumLegendPosition.None, "false", "true") & ",")
+        sb.AppendLine("   visible: " & If(BaseChart IsNot Nothing AndAlso BaseChart.LegendPosition = enumLegendPosition.None, "false", "true") & ",")
 
         Dim tempstr = Style.Legend.ToString
         ' A legend style string replaces the default 1px black border rather than adding to it.
@@ -418,7 +417,7 @@ Public Class SyncfusionPivotChart
         ' near and far follow reading order. For top and bottom, near is the left end and far is
         ' the right end. For left and right, near is the top and far is the bottom. None has no
         ' case, so no position is written.
-        Select Case BaseChart.LegendPosition
+        Select Case If(BaseChart Is Nothing, enumLegendPosition.None, BaseChart.LegendPosition)
             Case enumLegendPosition.BottomCenter
                 sb.AppendLine("   position: ""bottom"", ")
                 sb.AppendLine("   alignment: ""center"",")
