@@ -73,7 +73,7 @@ Public Class SyncfusionSparkline
                 If Not String.IsNullOrEmpty(Txt) Then
                     Txt &= ","
                 End If
-                Txt &= Val(rowItem(rowItem.Table.Columns(0).ColumnName))
+                Txt &= Val(rowItem(rowItem.Table.Columns(0).ColumnName)).ToString(System.Globalization.CultureInfo.InvariantCulture)
             Next
             Return "[" & Txt & "]"
         End If
