@@ -406,8 +406,8 @@ Public MustInherit Class dbChartBase
             ' keeps its own TableStyleSettings.
             If _TableStyle Is Nothing Then
                 If BaseChart IsNot Nothing Then
-                    If BaseChart.Style IsNot Nothing Then Return BaseChart.TableStyle
-                    If DashboardPage IsNot Nothing AndAlso DashboardPage.DefaultChartStyle IsNot Nothing Then Return DashboardPage.DefaultTableStyle
+                    If BaseChart.TableStyle IsNot Nothing Then Return BaseChart.TableStyle
+                    If DashboardPage IsNot Nothing AndAlso DashboardPage.DefaultTableStyle IsNot Nothing Then Return DashboardPage.DefaultTableStyle
                 Else
                     If Not IsBaseChart Then _TableStyle = New TableStyleSettings()
                 End If
