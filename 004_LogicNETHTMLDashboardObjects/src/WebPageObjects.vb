@@ -234,9 +234,9 @@ Public Class FontStyle
         ' several elements gives them different colours in call order.
         If CollorPallet IsNot Nothing Then
             Dim ColorPallet As String() = Split(CollorPallet, ",")
-            ' The index wraps to 0 once it reaches UBound of the split array. Entries are split on
+            ' The index wraps to 0 once it passes UBound of the split array. Entries are split on
             ' "," with no trimming, so spaces around names are kept in the CSS.
-            If CollorPalletIndex >= UBound(ColorPallet) Then
+            If CollorPalletIndex > UBound(ColorPallet) Then
                 CollorPalletIndex = 0
             End If
             sb.Append("color: " & ColorPallet(CollorPalletIndex) & "; ")
@@ -359,7 +359,7 @@ Public Class BackgroundStyle
         ' repeated calls cycle the background colours.
         If BackgroundColorPallet IsNot Nothing Then
             Dim ColorPallet As String() = Split(BackgroundColorPallet, ",")
-            If PalletIndex >= UBound(ColorPallet) Then
+            If PalletIndex > UBound(ColorPallet) Then
                 PalletIndex = 0
             End If
             sb.Append("background: " & ColorPallet(PalletIndex) & "; ")
