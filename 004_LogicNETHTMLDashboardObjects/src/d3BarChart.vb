@@ -30,6 +30,7 @@ Public Class d3BarChart : Inherits dbChartBase
 
         ' Must run before ToHTML, because GenScript sets ErrorMessage and ToHTML reads it to
         ' choose between the chart div and the error div.
+        ErrorMessage = ""
         Script = GenScript()
         If Trim(ErrorMessage) = "" Then
             ' The call is only emitted when GenScript succeeded; on error no function named
@@ -222,7 +223,7 @@ Public Class d3BarChart : Inherits dbChartBase
                 End If
                 ' x is the label's index, not its text, for example {x: 0, y:5} for the first
                 ' label. The label text is resolved by tickFormat.
-                sbDataPoints.AppendLine("{x: " & Consolidator.Points.Labels(kv.Key) & ", y:" & kv.Value & "}")
+                sbDataPoints.AppendLine("{x: " & Consolidator.Points.Labels(kv.Key) & ", y:" & Convert.ToString(kv.Value, System.Globalization.CultureInfo.InvariantCulture) & "}")
 
             Next
             sbData.Append(sbDataPoints.ToString)
