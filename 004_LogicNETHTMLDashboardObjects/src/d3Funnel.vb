@@ -109,7 +109,7 @@ Public Class d3Funnel
             Dim pointCount As Integer = 0
             For Each pt In Consolidator.Points.Series(series)
                 If SblblArray.Length > 0 Then SblblArray.Append(",")
-                SblblArray.AppendLine("{'label': " & JsString(CStr(pt.Key)) & ", 'value':" & pt.Value & ", 'color':" & CG.NextColor() & "}")
+                SblblArray.AppendLine("{'label': " & JsString(CStr(pt.Key)) & ", 'value':" & Convert.ToString(pt.Value, System.Globalization.CultureInfo.InvariantCulture) & ", 'color':" & CG.NextColor() & "}")
                 pointCount = pointCount + 1
                 ' The check runs after the point is added, so 16 points are listed before the loop
                 ' exits.
@@ -129,7 +129,7 @@ Public Class d3Funnel
             ' remainder is dropped.
             If othersVal > 0 Then
                 If SblblArray.Length > 0 Then SblblArray.Append(",")
-                SblblArray.AppendLine("{'label': 'Others', 'value':" & othersVal & ", 'color':" & CG.NextColor() & "}")
+                SblblArray.AppendLine("{'label': 'Others', 'value':" & othersVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", 'color':" & CG.NextColor() & "}")
             End If
             SBData.Append(SblblArray.ToString())
             SBAll.AppendLine(SBData.ToString())
