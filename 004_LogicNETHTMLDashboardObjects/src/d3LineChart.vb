@@ -227,7 +227,7 @@ Public Class d3LineChart : Inherits dbChartBase
                 End If
                 ' x is the label's index, resolved to text by tickFormat. For example, the second
                 ' label with value 12 gives {x: 1, y:12}.
-                sbDataPoints.AppendLine("{x: " & Consolidator.Points.Labels(kv.Key) & ", y:" & kv.Value & "}")
+                sbDataPoints.AppendLine("{x: " & Consolidator.Points.Labels(kv.Key) & ", y:" & Convert.ToString(kv.Value, System.Globalization.CultureInfo.InvariantCulture) & "}")
 
             Next
             sbData.Append(sbDataPoints.ToString)
