@@ -199,7 +199,7 @@ Public Class d3LiquidFillGauge : Inherits dbChartBase
             sb.AppendLine("config" & ID & ".waveAnimateTime = " & waveAnimateTime & ";")
             ' Percentage is inserted as a bare number, as in "loadLiquidFillGauge("c_ab12",
             ' 75,configc_ab12);".
-            sb.AppendLine("var gauge" & ID & " = loadLiquidFillGauge(""" & ID & """, " & Percentage & ",config" & ID & ");")
+            sb.AppendLine("var gauge" & ID & " = loadLiquidFillGauge(""" & ID & """, " & Percentage.ToString(System.Globalization.CultureInfo.InvariantCulture) & ",config" & ID & ");")
 
 
             Return sb.ToString
