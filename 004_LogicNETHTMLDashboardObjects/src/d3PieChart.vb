@@ -162,7 +162,7 @@ Public Class d3PieChart
             For Each Pr As KeyValuePair(Of String, Double) In Consolidator.Points.Series(sKey)
                 If SBSeries.Length > 0 Then SBSeries.Append(",")
                 ' The label sits inside a single-quoted JS literal, so it has to be escaped.
-                SBSeries.AppendLine("{'label': '" & EncodeJsString(Pr.Key) & "', 'value':" & CStr(Pr.Value) & ", 'color':" & ClrGen.NextColor & "}")
+                SBSeries.AppendLine("{'label': '" & EncodeJsString(Pr.Key) & "', 'value':" & Pr.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", 'color':" & ClrGen.NextColor & "}")
                 nPoint += 1
                 ' nPoint is incremented before the test, so the loop stops after the 16th
                 ' point.
@@ -181,7 +181,7 @@ Public Class d3PieChart
             ' A remainder that is zero or negative adds no "Others" slice.
             If TotOHer > 0 Then
                 If SBSeries.Length > 0 Then SBSeries.Append(",")
-                SBSeries.AppendLine("{'label': 'Others', 'value':" & CStr(TotOHer) & ", 'color':" & ClrGen.NextColor & "}")
+                SBSeries.AppendLine("{'label': 'Others', 'value':" & TotOHer.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", 'color':" & ClrGen.NextColor & "}")
             End If
 
 
