@@ -23,6 +23,7 @@ Public Class d3SparkLine
         LstJSFiles.Clear()
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/d3/d3.min.js""></script>")
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/nvd3/build/nv.d3.js""></script>")
+        ErrorMessage = ""
         Script = GenScript()
         ' FunctionCall stays empty on error so the page makes no call for a widget that produced
         ' no script.
@@ -101,7 +102,7 @@ Public Class d3SparkLine
             If Not String.IsNullOrEmpty(str) Then str = str & ","
             ' Val reads the leading number of the text, so "12abc" gives 12 and non-numeric text
             ' gives 0.
-            str = str & Val(Row(Row.Table.Columns(0).ColumnName))
+            str = str & Val(Row(Row.Table.Columns(0).ColumnName)).ToString(System.Globalization.CultureInfo.InvariantCulture)
         Next
         Return str
     End Function
