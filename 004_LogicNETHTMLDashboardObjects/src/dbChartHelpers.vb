@@ -136,12 +136,12 @@ Public Class ClasChartDataConsolidator
                 Dim ColField As String = Trim(ValCols(0))
                 If Trim(LabelCol) = "" Then
                     Me._Points("", DR(Trim(SeriesCol))) += Val(DR(Trim(ColField)) & "")
-                    If Me._Points("", Trim(ColField)) > Me._Points.MaxValue Then Me._Points.MaxValue = Me._Points("", Trim(ColField))
+                    If Me._Points("", DR(Trim(SeriesCol))) > Me._Points.MaxValue Then Me._Points.MaxValue = Me._Points("", DR(Trim(SeriesCol)))
                 Else
                     ' With a series column, only the first value column is summed, per label
                     ' and series.
                     Me._Points((DR(LabelCol) & ""), ((DR(Trim(SeriesCol)) & ""))) += Val(DR(Trim(ColField)) & "")
-                    If Me._Points(DR(LabelCol), Trim(ColField)) > Me._Points.MaxValue Then Me._Points.MaxValue = Me._Points((DR(LabelCol) & ""), Trim(ColField))
+                    If Me._Points((DR(LabelCol) & ""), ((DR(Trim(SeriesCol)) & ""))) > Me._Points.MaxValue Then Me._Points.MaxValue = Me._Points((DR(LabelCol) & ""), ((DR(Trim(SeriesCol)) & "")))
                 End If
             Else
 
