@@ -126,10 +126,10 @@ Public Class dbContainer
 
             HTMLBuilder.AppendLine("    </div>")
             HTMLBuilder.AppendLine("</div>")
-            If (DashboardPage.MasonryLayout) = True Then
-                HTMLBuilder.AppendLine("</div>")
-            End If
         ElseIf DashboardPage.DoNotPlotContainer = True AndAlso DashboardPage.IsPivotTable = False Then
+            HTMLBuilder.AppendLine("</div>")
+        End If
+        If (DashboardPage.MasonryLayout) = True Then
             HTMLBuilder.AppendLine("</div>")
         End If
         Return HTMLBuilder.ToString
