@@ -42,7 +42,7 @@ Partial Public Class dbIcons
         Public Shared Property user_circle As New dbIconInfo("fa fa-user-circle")
         Public Shared Property user_circle_o As New dbIconInfo("fa fa-user-circle-o")
         Public Shared Property user_o As New dbIconInfo("fa fa-user-o")
-        Public Shared Property user_plus As New dbIconInfo("fa fa-user_plus")
+        Public Shared Property user_plus As New dbIconInfo("fa fa-user-plus")
         Public Shared Property user_secret As New dbIconInfo("fa fa-user-secret")
         Public Shared Property user_times As New dbIconInfo("fa fa-user-times")
         Public Shared Property users As New dbIconInfo("fa fa-users")
