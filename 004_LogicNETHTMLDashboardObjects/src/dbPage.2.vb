@@ -400,8 +400,8 @@ Public Class dbPage
             .AppendLine("	<meta charset=""utf-8"" />")
             .AppendLine("	<title>^^MAINTITLE^^</title>")
             .AppendLine("	<meta content=""width=device-width, initial-scale=1.0, maximum-scale=1.0, user-scalable=no"" name=""viewport"" />")
-            .AppendLine("	<meta content="" name=""description"" />")
-            .AppendLine("	<meta content="" name=""author"" />")
+            .AppendLine("	<meta content="""" name=""description"" />")
+            .AppendLine("	<meta content="""" name=""author"" />")
 
             .AppendLine("	<!-- ================== BEGIN BASE CSS STYLE ================== -->")
             .AppendLine("	<link href=""http://fonts.googleapis.com/css?family=Open+Sans:300,400,600,700"" rel=""stylesheet"" />")
@@ -431,6 +431,7 @@ Public Class dbPage
                 .AppendLine("<script src=""<<DOMAIN>>Content/assets/plugins/pace/pace.min.js""></script>")
                 .AppendLine("<script src=""<<DOMAIN>>Content/assets/plugins/pace/masonry.js""></script>")
                 .AppendLine("<!-- ================== END BASE JS ================== -->")
+                .AppendLine("^^SCRIPTFILES^^")
             Else
                 .AppendLine("	<link href=""" + MainDomain + "/content/assets/plugins/jquery-ui/themes/base/minified/jquery-ui.min.css"" rel=""stylesheet"" />")
                 .AppendLine("	<link href=""" + MainDomain + "/content/assets/css/style.min.css"" rel=""stylesheet"" />")
@@ -477,12 +478,12 @@ Public Class dbPage
                 .AppendLine("<div id=""page-container"" class=""fade"">")
             End If
 
-            .AppendLine("           <div " & HeaderStyle & " id=""content"" class="">")
+            .AppendLine("           <div " & HeaderStyle & " id=""content"" class="""">")
             .AppendLine("               <h1 class=""page-header"">^^PAGEHEADER^^ <small>^^HEADERDESC^^</small></h1>")
             .AppendLine("           </div>")
             .AppendLine(GetStyle())
             .AppendLine("^^BODY^^")
-            If Not IsSyncfusion = True Then .AppendLine("</div>")
+            If (Not IsPivotTable) AndAlso (Not IsSyncfusion = True) Then .AppendLine("</div>")
             .AppendLine("<script>")
             If (Not IsPivotTable) AndAlso (Not IsSyncfusion = True) Then
                 .AppendLine("$(document).ready(function() {")
@@ -564,6 +565,8 @@ Public Class dbPage
 
     Public Overrides Function Generate(ByVal ErrorMessage As String) As String
         LstJSFiles.Clear()
+        Scripts.Clear()
+        ScriptInit.Clear()
 
         LstJSFiles.Add("<!-- ================== BEGIN BASE JS ================== -->")
         If IsSyncfusion = False Then
@@ -616,7 +619,7 @@ Public Class dbPage
                 Dim tp As dbPage = lstPages(i)
                 tp.TabID = System.Guid.NewGuid().ToString("N").ToLower()
 
-                tabSB.AppendLine("<li class=""active"">")
+                tabSB.AppendLine("<li class=""" & If(i = 0, "active", "") & """>")
                 tabSB.AppendLine("<a class=""nav-link "" data-toggle=""tab"" href=""#" & tp.TabID & """ role=""tab""><i class=""fa fa-list""></i>" & tp.Header & "</a>")
                 tabSB.AppendLine("</li>")
             Next
@@ -628,7 +631,7 @@ Public Class dbPage
             For Each p As dbPage In lstPages
 
                 Dim pSB As New System.Text.StringBuilder()
-                pSB.AppendLine("<div class=""tab-pane fade in show active"" id=""" & p.TabID & """ role=""tabpanel"">")
+                pSB.AppendLine("<div class=""tab-pane fade" & If(p Is lstPages(0), " in show active", "") & """ id=""" & p.TabID & """ role=""tabpanel"">")
 
                 If Not p.Objects Is Nothing Then
                     For Each itm As dbObjectBase In p.Objects
@@ -636,8 +639,8 @@ Public Class dbPage
                         ' those values are read from the item only after it has been built.
                         itm.Build()
                         pSB.AppendLine(itm.HTML)
-                        ' Scripts and ScriptInit are fields, and nothing in Generate clears them,
-                        ' so they keep anything appended by earlier calls on the same page.
+                        ' Scripts and ScriptInit are fields, cleared at the start of Generate,
+                        ' so they hold only what this call appends.
                         If Not Trim(itm.Script) = "" Then Scripts.AppendLine(itm.Script)
                         If Not Trim(itm.FunctionCall) = "" Then ScriptInit.AppendLine(itm.FunctionCall)
                     Next
@@ -694,7 +697,11 @@ Public Class dbPage
         Dim SBJSFilesAlt As New System.Text.StringBuilder()
         Dim SBCSSFilesAlt As New System.Text.StringBuilder()
 
-        For Each itm As dbObjectBase In Objects
+        Dim filePages As New List(Of dbPage)(lstPages)
+        If filePages.Count = 0 Then filePages.Add(Me)
+        For Each fp As dbPage In filePages
+        If fp.Objects Is Nothing Then Continue For
+        For Each itm As dbObjectBase In fp.Objects
             For Each lst As String In itm.LstJSFiles
                 If Not LstJSFiles.Contains(lst) Then
 
@@ -721,6 +728,7 @@ Public Class dbPage
                     Me.LstJSFiles.Add(lst)
                 End If
             Next
+        Next
         Next
 
         InnerHTML = Replace(InnerHTML, "^^SCRIPTFILES^^", SBJSFiles.ToString(), , , CompareMethod.Text)
