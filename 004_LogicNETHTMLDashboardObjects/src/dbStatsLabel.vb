@@ -160,7 +160,7 @@ Imports System.Drawing
                 End If
                 SB.AppendLine("        <div class=""stats-info"">")
                 SB.AppendLine("            <h4>" + Me.MainTitle + "</h4>")
-                SB.AppendLine("            <p>" + Me.MainValue + "<p>")
+                SB.AppendLine("            <p>" + Me.MainValue + "</p>")
                 SB.AppendLine("        </div>")
                 SB.AppendLine("        <div class=""stats-link"">")
                 ' When SubValue is blank, SubValueTitle and the trend icon are left out.
