@@ -58,7 +58,7 @@ Public Class dbStatsLabelTemplate3
     Public Overrides Function ToString() As String
 
         ' When Name is blank, a fixed text is returned instead.
-        If Trim(Name) <> "" Then Return Name Else Return "dbStatsLabelTemplate1"
+        If Trim(Name) <> "" Then Return Name Else Return "dbStatsLabelTemplate3"
 
     End Function
     Public Overrides Sub Build()
@@ -98,8 +98,8 @@ Public Class dbStatsLabelTemplate3
 
         SB.AppendLine("                </div>")
         SB.AppendLine("                <div class=""col-xs-9 text-right"">")
-        SB.AppendLine("                    <div style=""font-size: 40px;"">" + Me.MainValue + "</div>")
-        SB.AppendLine("                    <div style=""font-size: 16px;"">" + Me.MainTitle + "</div>")
+        SB.AppendLine("                    <div style=""font-size: 40px;"">" + System.Net.WebUtility.HtmlEncode(Me.MainValue) + "</div>")
+        SB.AppendLine("                    <div style=""font-size: 16px;"">" + System.Net.WebUtility.HtmlEncode(Me.MainTitle) + "</div>")
 
         SB.AppendLine("                </div>")
         SB.AppendLine("            </div>")
@@ -107,7 +107,7 @@ Public Class dbStatsLabelTemplate3
         ' The footer is always written, and SubValueTitle never appears in this layout.
         SB.AppendLine("        <div class=""panel-footer"">")
         ' The description is added in brackets only when it is not blank.
-        SB.AppendLine("            <span class=""pull-left"">" + SubValue + If(Trim(Description) <> "", "(" + Description + ")", "") + "</span>")
+        SB.AppendLine("            <span class=""pull-left"">" + System.Net.WebUtility.HtmlEncode(SubValue) + If(Trim(Description) <> "", "(" + System.Net.WebUtility.HtmlEncode(Description) + ")", "") + "</span>")
         If TrendIcon IsNot Nothing Then SB.AppendLine("        <span class=""pull-right""><i class=""" + Me.TrendIcon.IconName + """></i></span>")
         SB.AppendLine("            <div class=""clearfix""></div>")
         SB.AppendLine("        </div>")
