@@ -120,6 +120,7 @@ Public Class flotBarChart
         JSArr.AppendLine("                order: 1")
         JSArr.AppendLine("                }")
         JSArr.AppendLine("            },")
+        JSArr.AppendLine("    xaxis: { ticks: xLabel },")
         JSArr.AppendLine("    valueLabels: {")
         JSArr.AppendLine("                    show: true")
         JSArr.AppendLine("                }")
