@@ -147,8 +147,8 @@ Public Class flotLineChart
         JSArr.AppendLine("            if (item) {")
         ' The tooltip is rebuilt only when the hovered point changes, and it is removed once the
         ' cursor leaves all points.
-        JSArr.AppendLine("                if (previousPoint !== item.dataIndex) {")
-        JSArr.AppendLine("                    previousPoint = item.dataIndex;")
+        JSArr.AppendLine("                if (previousPoint !== item.seriesIndex + ':' + item.dataIndex) {")
+        JSArr.AppendLine("                    previousPoint = item.seriesIndex + ':' + item.dataIndex;")
         JSArr.AppendLine("                    $(""#" & tooltipID & """).remove();")
         JSArr.AppendLine("                    var y = item.datapoint[1].toFixed(2);")
         JSArr.AppendLine("                    var content = item.series.label + "" "" + y;")
