@@ -11,8 +11,8 @@ Public Class flotPieChart
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/flot/jquery.flot.resize.min.js""></script>")
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/flot/jquery.flot.pie.min.js""></script>")
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/flot/jquery.flot.orderBars.js""></script>")
-        ' GenScript here never sets ErrorMessage, so the startup call is emitted whenever
-        ' ErrorMessage was already empty.
+        ' GenScript sets ErrorMessage only when no data source is set, so otherwise the startup
+        ' call is emitted whenever ErrorMessage was already empty.
         Script = GenScript()
 
         If Trim(ErrorMessage) = "" Then
@@ -62,6 +62,10 @@ Public Class flotPieChart
 
     Public Property PlotAsDonought As Boolean
     Private Function PrepareData() As String
+        If DataSource Is Nothing Then
+            ErrorMessage = "No data source has been set for this chart."
+            Return ""
+        End If
         Dim origCnt = DataSource.Rows.Count
         Consolidator.Consolidate(DataSource)
         Dim JSArr As New System.Text.StringBuilder
@@ -114,6 +118,9 @@ Public Class flotPieChart
             ' Leaving after the first series means datapie is declared only once.
             Exit For
         Next
+        If JSArr.Length = 0 Then
+            JSArr.AppendLine("var datapie = [];")
+        End If
         Return JSArr.ToString
     End Function
 
