@@ -171,22 +171,22 @@ Public Class DashboardBase
                         info.PreviousStartDate = info.PreviousEndDate
                     Case DashboardPeriod.Week
                         Dim DOW As DayOfWeek = Today.DayOfWeek
-                        info.StartDate = Today
-                        info.EndDate = Today.AddDays(-6)
+                        info.StartDate = Today.AddDays(-6)
+                        info.EndDate = Today
 
                         info.PreviousEndDate = info.StartDate.Value.AddDays(-1)
                         info.PreviousStartDate = info.PreviousEndDate.Value.AddDays(-6)
 
                     Case DashboardPeriod.Month
-                        info.StartDate = Today
-                        info.EndDate = Today.AddDays(-29)
+                        info.StartDate = Today.AddDays(-29)
+                        info.EndDate = Today
                         info.PreviousEndDate = info.StartDate.Value.AddDays(-1)
                         info.PreviousStartDate = info.PreviousEndDate.Value.AddDays(-29)
 
                     Case DashboardPeriod.Quarter
                     Case DashboardPeriod.Year
-                        info.StartDate = Today
-                        info.EndDate = Today.AddDays(-365)
+                        info.StartDate = Today.AddDays(-365)
+                        info.EndDate = Today
                         info.PreviousEndDate = info.StartDate.Value.AddDays(-1)
                         info.PreviousStartDate = info.PreviousEndDate.Value.AddDays(-365)
 
