@@ -42,9 +42,9 @@ Public Class LogicDashboard
     ''' so later changes to them do not reach charts already in LstCharts.
     ''' </summary>
     Public Sub AddChart(ByVal Chart As dbChart, ByVal Title As String, ByVal ColSpan As Int16)
-        ' Once LstCharts holds exactly ObjectCount items, further charts are dropped; zero means
+        ' Once LstCharts holds ObjectCount items or more, further charts are dropped; zero means
         ' no cap. The other Add methods do not check this, but their items still count towards it.
-        If ObjectCount > 0 And LstCharts.Count = ObjectCount Then Exit Sub
+        If ObjectCount > 0 And LstCharts.Count >= ObjectCount Then Exit Sub
         If Not Chart.DataSource Is Nothing Then
             ' Only a request for 4 is resized, and only when the chart already has data. 20 or
             ' more rows give 12 and 10 to 19 rows give 6. Fewer rows give 6 for heights 500, 325
@@ -121,7 +121,7 @@ Public Class LogicDashboard
     ''' and used as given, with the span left at the default of 4.
     ''' </summary>
     Public Sub AddChart(ByVal Chart As dbChart, ByVal Title As String, ByVal Panel As dbObjectBase)
-        If ObjectCount > 0 And LstCharts.Count = ObjectCount Then Exit Sub
+        If ObjectCount > 0 And LstCharts.Count >= ObjectCount Then Exit Sub
 
         Chart.EnableZooming = EnableZooming
         Chart.Enable3D = Enable3D
@@ -412,7 +412,7 @@ Public Class LogicDashboard
 
                     If DtFiltered.Rows.Count > 0 Then
                         Sql = New System.Text.StringBuilder
-                        Sql.Append("SELECT " & Ky.Value)
+                        Sql.Append("SELECT [" & Ky.Value & "]")
                         Sql.AppendLine(" FROM " & DtTable.TableName)
                         ' The label's DataSource holds the whole column, one row per source row.
                         ' MainValue comes from the first row of the consolidated table.
@@ -465,10 +465,10 @@ Public Class LogicDashboard
         End If
 
         Dim ChartKeysGroup As String = ""
-        ' Runs only with at least two DcLabelDic columns. The first two are summed per value of
-        ' the first DcNumericDic column; the first sum becomes a DontPlot series and the second
-        ' the plotted values.
-        If DcLabelDic.Count > 1 Then
+        ' Runs only with at least two DcLabelDic columns and one DcNumericDic column. The first two
+        ' are summed per value of the first DcNumericDic column; the first sum becomes a DontPlot
+        ' series and the second the plotted values.
+        If DcLabelDic.Count > 1 AndAlso DcNumericDic.Count > 0 Then
             Dim xField As String = DcNumericDic.Values.ToList(0)
             Dim SeriesX As String = DcLabelDic.Values.ToList(0)
             Dim SeriesY As String = DcLabelDic.Values.ToList(1)
@@ -892,11 +892,11 @@ Public Class LogicDashboard
     ''' </summary>
     Private Function NextContainer(ByVal ColSpan As Int16) As Int16
         If ColSpan < VarNextContainer Then
-            ' When 12 minus (remaining + requested) is between 1 and 3, the request is widened to
-            ' the whole remainder. Example: with 6 left, a request for 4 gives 12 - 10 = 2, so 6
-            ' is returned and the row closes. With 8 left, a request for 4 gives 0, so 4 is
+            ' When remaining minus requested is between 1 and 3, the request is widened to
+            ' the whole remainder. Example: with 6 left, a request for 4 gives 6 - 4 = 2, so 6
+            ' is returned and the row closes. With 8 left, a request for 4 gives 4, so 4 is
             ' returned and 4 are left.
-            If (12 - (VarNextContainer + ColSpan)) < 4 AndAlso (12 - (VarNextContainer + ColSpan)) > 0 Then
+            If (VarNextContainer - ColSpan) < 4 AndAlso (VarNextContainer - ColSpan) > 0 Then
 
                 Dim RetVal As Integer = VarNextContainer
                 VarNextContainer = 12
@@ -956,7 +956,7 @@ Public Class LogicDashboard
             ElseIf DcNumericDic.Count > 1 Then
                 Chart.xAxisFieldName = DcLabelDic.Values(0)
                 Chart.yAxisFieldName = DcNumericDic.Values(0)
-                Chart.AddSeries(DcLabelDic.Values(1), dbChart.SeriesType.DontPlot)
+                If DcLabelDic.Count > 1 Then Chart.AddSeries(DcLabelDic.Values(1), dbChart.SeriesType.DontPlot)
             End If
         End If
 
