@@ -357,6 +357,7 @@ Public Class LogicDashboard
         End If
         ChartInfoObj.Chart = Table
         ChartInfoObj.Title = Title
+        ChartInfoObj.Panel = Panel
 
 
         LstCharts.Add(ChartInfoObj)
@@ -1079,7 +1080,7 @@ Public Class LogicDashboard
         UpdateStatus("Preparing to generate dashboard...")
         Dim Page As New dbPage
 
-        If Trim(DtTable.TableName) = "" Then DtTable.TableName = "Data"
+        If DtTable IsNot Nothing AndAlso Trim(DtTable.TableName) = "" Then DtTable.TableName = "Data"
         If Trim(VarTitle) = "" Then
             Page.Header = "Dashboard"
         Else
@@ -1283,7 +1284,7 @@ Public Class LogicDashboard
             ElseIf DicStringColumns.Count > 1 Then
                 Chart.xAxisFieldName = DicNumericColumns.Values(0)
                 Chart.yAxisFieldName = DicStringColumns.Values(0)
-                Chart.AddSeries(DicNumericColumns.Values(1), dbChart.SeriesType.Bar)
+                If DicNumericColumns.Count > 1 Then Chart.AddSeries(DicNumericColumns.Values(1), dbChart.SeriesType.Bar)
             End If
 
         End If
@@ -1386,10 +1387,13 @@ Public Class LogicDashboard
     ''' because the Add would throw.
     ''' </summary>
     Private Function GetMonthWiseDetails(ByVal Dt As DataTable, ByVal DateFieldName As String, ByVal SeriesCol As String, ByVal RecordsToFetch As Integer, ByVal ParamArray MeasureFields() As String) As DataTable
+        Dim CodeAdded, MonthAdded As Boolean
         Try
             Dim Sb As New Text.StringBuilder
             Dt.Columns.Add("Month_Code", GetType(Int32))
+            CodeAdded = True
             Dt.Columns.Add("Month", GetType(String))
+            MonthAdded = True
             For Each Row In Dt.Rows
                 If IsDate(Row(DateFieldName)) = True Then
                     ' The string "yyyy"+"MM" is converted to Int32 on assignment, e.g. 15 Mar 2023
@@ -1418,7 +1422,7 @@ Public Class LogicDashboard
                 Sb.AppendLine("," & SeriesCol)
             End If
             If RecordsToFetch > 0 Then
-                Sb.AppendLine(" ORDER BY  " & MeasureFields(0) & ", Month_Code ")
+                Sb.AppendLine(" ORDER BY  " & MeasureFields(0) & " Desc, Month_Code ")
             Else
                 Sb.AppendLine(" ORDER BY Month_Code ")
             End If
@@ -1436,10 +1440,10 @@ Public Class LogicDashboard
         Finally
             ' Contains is checked because the success path has already removed these columns
             ' before Finally runs.
-            If Dt.Columns.Contains("Month") Then
+            If MonthAdded AndAlso Dt.Columns.Contains("Month") Then
                 Dt.Columns.Remove("Month")
             End If
-            If Dt.Columns.Contains("Month_Code") Then
+            If CodeAdded AndAlso Dt.Columns.Contains("Month_Code") Then
                 Dt.Columns.Remove("Month_Code")
             End If
         End Try
@@ -1507,7 +1511,7 @@ Public Class LogicDashboard
             Dt.Columns.Remove("Year_Code")
             Return DtMonth
         Catch ex As Exception
-            MsgBox(ex.Message)
+            UpdateStatus(ex.Message)
         Finally
 
 
@@ -1565,7 +1569,7 @@ Public Class LogicDashboard
                 Sb.AppendLine("," & SeriesCol)
             End If
             If RecordsToFetch > 0 Then
-                Sb.AppendLine(" ORDER BY  " & MeasureFields(0) & ", Year ")
+                Sb.AppendLine(" ORDER BY  " & MeasureFields(0) & " Desc, Year ")
             Else
                 Sb.AppendLine(" ORDER BY Year ")
             End If
@@ -1629,7 +1633,7 @@ Public Class LogicDashboard
                 Sb.AppendLine("," & SeriesCol)
             End If
             If RecordsToFetch > 0 Then
-                Sb.AppendLine(" ORDER BY  " & MeasureFields(0) & ", Year ")
+                Sb.AppendLine(" ORDER BY  " & MeasureFields(0) & " Desc, Year ")
             Else
                 Sb.AppendLine(" ORDER BY Year_Code, Year ")
             End If
@@ -1722,10 +1726,13 @@ Public Class LogicDashboard
     ''' Groups the measures by day of the week, ordered Sunday first unless a limit is set.
     ''' </summary>
     Private Function GetWeekDayNameWiseTable(ByVal Dt As DataTable, ByVal DateFieldName As String, ByVal SeriesCol As String, ByVal RecordsToFetch As Integer, ByVal ParamArray MeasureFields() As String) As DataTable
+        Dim NameAdded, CodeAdded As Boolean
         Try
             Dim Sb As New Text.StringBuilder
             Dt.Columns.Add("WeekDayName", GetType(String))
+            NameAdded = True
             Dt.Columns.Add("WeekDayCode", GetType(Int32))
+            CodeAdded = True
             For Each Row In Dt.Rows
                 If IsDate(Row(DateFieldName)) = True Then
                     Row("WeekDayName") = CDate(Row(DateFieldName)).DayOfWeek
@@ -1751,7 +1758,7 @@ Public Class LogicDashboard
                 Sb.AppendLine("," & SeriesCol)
             End If
             If RecordsToFetch > 0 Then
-                Sb.AppendLine(" ORDER BY " & MeasureFields(0) & ",WeekDayCode ")
+                Sb.AppendLine(" ORDER BY " & MeasureFields(0) & " Desc,WeekDayCode ")
             Else
                 Sb.AppendLine(" ORDER BY WeekDayCode ")
             End If
@@ -1765,7 +1772,10 @@ Public Class LogicDashboard
             Return DtWeekDay
         Catch ex As Exception
 
-            MsgBox(ex.Message)
+            UpdateStatus(ex.Message)
+        Finally
+            If CodeAdded AndAlso Dt.Columns.Contains("WeekDayCode") Then Dt.Columns.Remove("WeekDayCode")
+            If NameAdded AndAlso Dt.Columns.Contains("WeekDayName") Then Dt.Columns.Remove("WeekDayName")
         End Try
         Return Nothing
     End Function
@@ -1897,7 +1907,6 @@ Public Class LogicDashboard
                 StatsLabel.TrendIcon.IconColor = Color.Green
             End If
 
-            ChartTemplateCount = ChartTemplateCount + 1
             If VarNextColumnIndex = 0 Then
                 VarNextColumnIndex = 4
             Else
@@ -2017,17 +2026,20 @@ Public Class LogicDashboard
     ''' source, while the copy keeps the raw date column.
     ''' </summary>
     Private Function GroupByDates(ByVal Dt As DataTable, ByVal DateFieldName As String, Optional ByVal PivotGrid As Boolean = False) As DataTable
+        Dim YearAdded, DateAdded As Boolean
         Try
             Dim StrDailyGrouping As List(Of String) = Split(Me.DashboardDateGrouping, ",").ToList
             Dim sb As New Text.StringBuilder
             If Dt.Columns.Contains("Year") = False Then
                 Dt.Columns.Add("Year", GetType(String))
+                YearAdded = True
 
             End If
             Dt.Columns.Add("Month", GetType(String))
             Dt.Columns.Add("WeekDayName", GetType(String))
             If Dt.Columns.Contains("Date") = False Then
                 Dt.Columns.Add("Date", GetType(DateTime))
+                DateAdded = True
             End If
 
             Dim DateColIndex As Integer = 0
@@ -2084,7 +2096,7 @@ Public Class LogicDashboard
                         Row("WeekDayName") = CDate(Row(DateFieldName)).DayOfWeek
                     End If
 
-                    Row("Date") = Format(Row(DateFieldName), "dd/MM/yyyy")
+                    Row("Date") = CDate(Row(DateFieldName)).Date
                 End If
             Next
             If PivotGrid Then
@@ -2116,10 +2128,10 @@ Public Class LogicDashboard
         Catch ex As Exception
         Finally
             If PivotGrid = False Then
-                If Dt.Columns.Contains("Year") Then Dt.Columns.Remove("Year")
+                If YearAdded AndAlso Dt.Columns.Contains("Year") Then Dt.Columns.Remove("Year")
                 If Dt.Columns.Contains("Month") Then Dt.Columns.Remove("Month")
                 If Dt.Columns.Contains("WeekDayName") Then Dt.Columns.Remove("WeekDayName")
-                If Dt.Columns.Contains("Date") Then Dt.Columns.Remove("Date")
+                If DateAdded AndAlso Dt.Columns.Contains("Date") Then Dt.Columns.Remove("Date")
 
             End If
         End Try
