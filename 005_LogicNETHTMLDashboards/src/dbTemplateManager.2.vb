@@ -175,7 +175,7 @@ Public Class dbTemplateManager
                 Return c
             Case dbChartType.PieChart
                 Dim c As New d3PieChart
-                c.PlotAsDonought = True
+                c.PlotAsDonought = False
                 c.DataSource = Dt
                 Return c
             Case dbChartType.Table
