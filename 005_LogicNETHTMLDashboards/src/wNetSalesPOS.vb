@@ -33,7 +33,7 @@ Public Class wNetSalesPOS
         With Sls
 
             ' The current-period query is limited to the current branch. The previous-period query
-            ' below does not set this flag.
+            ' below sets the same flag.
             .ShowDataForCurrentBranch = True
             .Txn.Calc_Net_Amt.Select(Aggregate.SUM, "Net_Sale")
             .UseDateFilter = True
@@ -51,6 +51,7 @@ Public Class wNetSalesPOS
         ' A new access object is used for the previous-period query.
         Sls = New ClassSalesDataAccess(ParentDashboard.ClsGlobalBase)
         With Sls
+            .ShowDataForCurrentBranch = True
             .Txn.Calc_Net_Amt.Select(Aggregate.SUM, "Net_Sale")
             .UseDateFilter = True
             .PropStartDate = ParentDashboard.Period.PreviousStartDate
