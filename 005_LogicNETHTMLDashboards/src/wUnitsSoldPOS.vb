@@ -33,7 +33,7 @@ Public Class wUnitsSoldPOS
         With Sls
 
             ' The current-period query is limited to the current branch. The previous-period query
-            ' below does not set this flag.
+            ' below sets the same flag.
             .ShowDataForCurrentBranch = True
             .Txn.Tot_Qty.Select(Aggregate.SUM, "Units_Sold")
             .UseDateFilter = True
@@ -51,6 +51,7 @@ Public Class wUnitsSoldPOS
         ' A new access object is used for the previous-period query.
         Sls = New ClassSalesDataAccess(ParentDashboard.ClsGlobalBase)
         With Sls
+            .ShowDataForCurrentBranch = True
             .Txn.Tot_Qty.Select(Aggregate.SUM, "Units_Sold")
             .UseDateFilter = True
             .PropStartDate = ParentDashboard.Period.PreviousStartDate
