@@ -397,6 +397,10 @@ Public Class ClassUIDBSettings
             ClsLogicDashboard.PivotAppearance = cmbPivotAppearance.SelectedText
             ClsLogicDashboard.PivotPageTemplate = cmbPivotTemplate.SelectedText
             ClsLogicDashboard.LoadTableOnStartupDateRangeIndex = cmbDateRangePivot.SelectedIndex
+            If cmbDateRangePivot.SelectedIndex = 5 Then
+                ClsLogicDashboard.TableFromDate = CDate(txtFromDateTable.Text)
+                ClsLogicDashboard.TableToDate = CDate(txtToDateTable.Text)
+            End If
             ' Serialized only after all fields are set, including properties this dialog never
             ' edits.
             VarData = JavaScriptSerializer.Serialize(ClsLogicDashboard)
@@ -453,7 +457,7 @@ Public Class ClassUIDBSettings
     End Sub
 
     Private Sub cmbDateRangeCharts_SelectedIndexChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles cmbDateRangeCharts.SelectedIndexChanged
-        If cmbDateRangeCharts.SelectedIndex = 4 Then
+        If cmbDateRangeCharts.SelectedIndex = 5 Then
             PropSetVisibilityForCharts = True
         Else
             PropSetVisibilityForCharts = False
@@ -461,7 +465,7 @@ Public Class ClassUIDBSettings
     End Sub
 
     Private Sub cmbDateRangePivot_SelectedIndexChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles cmbDateRangePivot.SelectedIndexChanged
-        If cmbDateRangePivot.SelectedIndex = 4 Then
+        If cmbDateRangePivot.SelectedIndex = 5 Then
             PropSetVisibilityForTables = True
         Else
             PropSetVisibilityForTables = False
