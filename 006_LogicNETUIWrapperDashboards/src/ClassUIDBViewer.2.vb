@@ -461,6 +461,7 @@ Public Class ClassUIDBViewer
             RptTitle = PropClass.Properties.ConfigStrings.RptName
         End If
 
+        Try
         DbGenerator = New LogicDashboard(RptTitle, RptPeriod)
         GetDBSetting()
 
@@ -504,6 +505,16 @@ Public Class ClassUIDBViewer
 
         End If
 
+        Finally
+            Try
+                If DbGenerator IsNot Nothing Then DbGenerator.Dispose()
+                DbGenerator = Nothing
+            Catch ex As Exception
+            End Try
+
+            If dbPage IsNot Nothing Then dbPage.Dispose()
+            dbPage = Nothing
+        End Try
     End Sub
     ''' <summary>
     ''' ScriptIgnore keeps this member out of JavaScriptSerializer output.
