@@ -384,6 +384,7 @@ Partial Public Class ClassUIDBViewer
     End Sub
 
     Public Sub DashboardAdv(ByVal ParaPath As String, AddDateTimeWithReportName As Boolean)
+        Dim DashboardGenerator As LogicDashboard = Nothing
         Try
             ' Cleared first, so this method always builds a fresh page. Only PivotTable with
             ' DoNotClearPage = True adds to an existing page.
@@ -457,9 +458,10 @@ Partial Public Class ClassUIDBViewer
             End If
 
             ' With DoNotClearPage = True, PivotTable adds its page as a tab on dbPage and writes
-            ' no file of its own. It also replaces DbGenerator with its own instance, so the
-            ' Finally below disposes that one.
+            ' no file of its own. It also replaces DbGenerator with its own instance, so this
+            ' method's generator is kept aside and the Finally below disposes both.
             If DbGenerator.AddPivotReportInDashboard Then
+                DashboardGenerator = DbGenerator
                 PivotTable(ParaPath, AddDateTimeWithReportName, True)
             End If
 
@@ -502,6 +504,7 @@ Partial Public Class ClassUIDBViewer
                 DbGenerator = Nothing
             Catch ex As Exception
             End Try
+            If DashboardGenerator IsNot Nothing Then DashboardGenerator.Dispose()
             If dbPage IsNot Nothing Then dbPage.Dispose()
             dbPage = Nothing
         End Try
@@ -696,6 +699,13 @@ Partial Public Class ClassUIDBViewer
                 Throw ex
             End If
             DisplayError(ex)
+        Finally
+            If DoNotClearPage = False Then
+                If DbGenerator IsNot Nothing Then DbGenerator.Dispose()
+                DbGenerator = Nothing
+                If dbPage IsNot Nothing Then dbPage.Dispose()
+                dbPage = Nothing
+            End If
         End Try
     End Sub
     Public Sub PivotTable(ByVal ParaPath As String)
