@@ -81,7 +81,7 @@ Public Class frmGSTPatch
 
                     ' The index is taken from the level of the first tax-bearing group. For
                     ' example, level 28 selects index 2, and level 30 selects index 0.
-                    cmbPreviousItemTaxGrpLevel.SelectedIndex = IIf(VarFilledGroupsLevel = 30, 0, 30 - VarFilledGroupsLevel)
+                    If VarFilledGroupsLevel > 0 Then cmbPreviousItemTaxGrpLevel.SelectedIndex = IIf(VarFilledGroupsLevel = 30, 0, 30 - VarFilledGroupsLevel)
 
                 End If
 
@@ -226,7 +226,7 @@ Public Class frmGSTPatch
 
             ' Same mapping as on the copy page: level 28 selects index 2, and level 30 selects
             ' index 0.
-            cmbGroupLevel.SelectedIndex = IIf(VarFilledGroupsLevel = 30, 0, 30 - VarFilledGroupsLevel)
+            If VarFilledGroupsLevel > 0 Then cmbGroupLevel.SelectedIndex = IIf(VarFilledGroupsLevel = 30, 0, 30 - VarFilledGroupsLevel)
 
         End If
 
@@ -352,8 +352,8 @@ Public Class frmGSTPatch
 
 
             Me.Cursor = Cursors.WaitCursor
-            ' Disabled before the level check. Only RefreshGSTTaxGroups, on re-entering the page,
-            ' enables it again.
+            ' Disabled before the level check. It is enabled again when a check below fails, or on
+            ' re-entering the page.
             btnSaveTaxGroups.Enabled = False
 
             ' Level 0 means nothing is selected. Exit Sub here still runs Finally.
@@ -362,6 +362,7 @@ Public Class frmGSTPatch
             Else
                 MessageBox.Show("Invalid GST Group Level...", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 If cmbGroupLevel.CanFocus Then cmbGroupLevel.Focus()
+                btnSaveTaxGroups.Enabled = True
                 Exit Sub
             End If
 
@@ -380,6 +381,7 @@ Public Class frmGSTPatch
                 ' Empty when none of the four required names appears in the list.
                 If VarTaxGroupsList.Trim = "" Then
                     MessageBox.Show("No Tax Group Selected.", "Invalid Selection", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    btnSaveTaxGroups.Enabled = True
                     Exit Sub
                 End If
 
