@@ -23,6 +23,7 @@ Imports System.Text
             LstJSFiles.Add("<script src=""<<DOMAIN>>assets/dist/pivot.js""></script>")
             LstJSFiles.Add("<script src=""<<DOMAIN>>assets/dist/c3_renderers.js""></script>")
         End If
+        ErrorMessage = ""
         Script = GenScript()
         If Trim(ErrorMessage) = "" Then
             FunctionCall = functionID & "();"

@@ -39,6 +39,7 @@ Public Class SyncfusionChart
         Else
             LstJSFiles.Add("<link href=""<<DOMAIN>>/16.1.0.37/js/web/flat-azure/ej.web.all.min.css"" rel=""stylesheet"">")
         End If
+        ErrorMessage = ""
         Script = GenScript()
         If Trim(Me.ErrorMessage) = "" Then
             Me.FunctionCall = functionID & "();"

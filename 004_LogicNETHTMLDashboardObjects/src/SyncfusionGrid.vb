@@ -15,6 +15,7 @@ Public Class SyncfusionGrid
             End If
         End If
         ' GenScript runs first because it sets ErrorMessage, which decides what ToHTML renders.
+        ErrorMessage = ""
         Script = GenScript()
         If Trim(ErrorMessage) = "" Then
             FunctionCall = functionID & "();"

@@ -23,6 +23,7 @@ Imports System.Text
 
         End If
 
+        ErrorMessage = ""
         Script = GenScript()
 
         If Trim(ErrorMessage) = "" Then

@@ -33,6 +33,7 @@ Public Class SyncfusionPivotTable
             LstJSFiles.Add("<link href=""<<DOMAIN>>/16.1.0.37/js/web/flat-azure/ej.web.all.min.css"" rel=""stylesheet"">")
         End If
 
+        ErrorMessage = ""
         Script = GenScript()
         If Trim(ErrorMessage) = "" Then
             FunctionCall = functionID & "();"

@@ -29,6 +29,7 @@ Public Class SyncfusionSparkline
         End If
 
         ' GenScript must run before ToHTML because it sets ErrorMessage.
+        ErrorMessage = ""
         Script = GenScript()
 
         If Trim(ErrorMessage) = "" Then

@@ -19,6 +19,7 @@ Public Class d3Funnel
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/d3/d3-funnel.min.js""></script>")
         ' GenScript must run before ToHTML: it sets ErrorMessage, which decides whether ToHTML
         ' emits the chart div or the error div.
+        ErrorMessage = ""
         Script = GenScript()
         ' The script draws the funnel as soon as it runs, so there is no function for the page to
         ' call.

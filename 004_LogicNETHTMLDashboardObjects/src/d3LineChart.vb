@@ -38,6 +38,7 @@ Public Class d3LineChart : Inherits dbChartBase
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/nvd3/build/nv.d3.js""></script>")
 
         ' Must run before ToHTML, which reads the ErrorMessage that GenScript may set.
+        ErrorMessage = ""
         Script = GenScript()
         ' No call is emitted on error, because the function variable is then never defined.
         If Trim(ErrorMessage) = "" Then

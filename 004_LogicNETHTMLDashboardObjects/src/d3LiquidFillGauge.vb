@@ -47,6 +47,7 @@ Public Class d3LiquidFillGauge : Inherits dbChartBase
         ' has to provide.
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/d3/liquidFillGauge.js""></script>")
 
+        ErrorMessage = ""
         Script = GenScript()
 
         ' The script calls loadLiquidFillGauge at top level, so it draws as soon as it runs and

@@ -22,6 +22,7 @@ Public Class d3PieChart
         Me.LstJSFiles.Clear()
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/d3/d3.min.js""></script>")
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/nvd3/build/nv.d3.js""></script>")
+        Me.ErrorMessage = ""
         Me.Script = GenScript()
         ' When there is an error, GenScript returns "" and defines no function, so no call is
         ' emitted.

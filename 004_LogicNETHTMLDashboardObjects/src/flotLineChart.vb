@@ -17,6 +17,7 @@ Public Class flotLineChart
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/flot/jquery.flot.orderBars.js""></script>")
         ' GenScript must run before the ErrorMessage checks below, because it is what sets
         ' ErrorMessage.
+        ErrorMessage = ""
         Script = GenScript()
         If Trim(ErrorMessage) = "" Then
             FunctionCall = functionID & "();"

@@ -11,8 +11,9 @@ Public Class flotPieChart
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/flot/jquery.flot.resize.min.js""></script>")
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/flot/jquery.flot.pie.min.js""></script>")
         LstJSFiles.Add("<script src=""<<DOMAIN>>Content/assets/plugins/flot/jquery.flot.orderBars.js""></script>")
-        ' GenScript sets ErrorMessage only when no data source is set, so otherwise the startup
-        ' call is emitted whenever ErrorMessage was already empty.
+        ' GenScript sets ErrorMessage only when no data source is set; otherwise the startup
+        ' call is emitted.
+        ErrorMessage = ""
         Script = GenScript()
 
         If Trim(ErrorMessage) = "" Then
