@@ -172,7 +172,7 @@ Public Class flotBarChart
                 End If
                 ' A point's x is the value Labels holds for its key. It matches the xLabel tick
                 ' only when that value is the label's position.
-                JSArrTemp.AppendLine("[" & Consolidator.Points.Labels(p.Key) & "," & p.Value & "]")
+                JSArrTemp.AppendLine("[" & Consolidator.Points.Labels(p.Key) & "," & Convert.ToString(p.Value, System.Globalization.CultureInfo.InvariantCulture) & "]")
             Next
             JSData.Append(JSArrTemp.ToString)
             JSData.Append("];")

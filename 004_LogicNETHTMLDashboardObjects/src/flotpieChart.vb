@@ -110,7 +110,7 @@ Public Class flotPieChart
 
                 ' Each point becomes one slice, so key "East" with value 12 gives {label:"East",
                 ' data:12, ...}.
-                JSArrTemp.AppendLine("{label:""" & JsText(p.Key) & """, data:" & p.Value & ",color:" & cg.NextColor & "}")
+                JSArrTemp.AppendLine("{label:""" & JsText(p.Key) & """, data:" & Convert.ToString(p.Value, System.Globalization.CultureInfo.InvariantCulture) & ",color:" & cg.NextColor & "}")
             Next
             JSData.Append(JSArrTemp.ToString)
             JSData.Append("];")
