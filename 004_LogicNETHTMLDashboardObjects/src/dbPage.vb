@@ -520,8 +520,8 @@ Public Class dbPage
             .AppendLine(vbTab + "<meta charset=""utf-8"" />")
             .AppendLine(vbTab + "<title>^^MAINTITLE^^</title>")
             .AppendLine(vbTab + "<meta content=""width=device-width, initial-scale=1.0, maximum-scale=1.0, user-scalable=no"" name=""viewport"" />")
-            .AppendLine(vbTab + "<meta content="" name=""description"" />")
-            .AppendLine(vbTab + "<meta content="" name=""author"" />")
+            .AppendLine(vbTab + "<meta content="""" name=""description"" />")
+            .AppendLine(vbTab + "<meta content="""" name=""author"" />")
             .AppendLine(vbTab + "<!-- ================== BEGIN BASE CSS STYLE ================== -->")
             .AppendLine(vbTab + "<link href=""http://fonts.googleapis.com/css?family=Open+Sans:300,400,600,700"" rel=""stylesheet"" />")
 
@@ -632,7 +632,7 @@ Public Class dbPage
 
             .AppendLine(GetStyle())
             .AppendLine("^^BODY^^")
-            If Me.IsSyncfusion = False Then .AppendLine("</div>")
+            If IsPivotTable = False AndAlso IsSyncfusion = False Then .AppendLine("</div>")
 
             .AppendLine("<script>")
             ' Dashboard is declared later in this same script block by ^^SCRIPT^^. That works
