@@ -715,9 +715,12 @@ Public Class dbPage
 
 
     Public Overrides Function Generate(ErrorMessage As String) As String
-        ' The list is reset on each call so that repeated Generate calls do not repeat the
-        ' base files. Entries added here also block widgets from emitting the same file again.
+        ' The lists are reset on each call so that repeated Generate calls do not repeat the
+        ' base files or the objects' scripts. Entries added here also block widgets from
+        ' emitting the same file again.
         LstJSFiles.Clear()
+        Scripts.Clear()
+        ScriptInit.Clear()
         LstJSFiles.Add("<!-- ================== BEGIN BASE JS ================== -->")
 
 
