@@ -105,8 +105,8 @@ Public Class flotBarChart
         Dim cnt = 1
         For Each ServiceDate In Consolidator.Points.Labels
             If cnt > 1 Then jsLabelsArray.Append(",")
-            ' Ticks sit at positions 1..n in label order, e.g. [1,'Q1'],[2,'Q2'].
-            jsLabelsArray.AppendLine("[" & cnt & ",'" & JsText(ServiceDate.Key) & "']")
+            ' Each tick sits at the label's position in Labels, the x of its points, e.g. [0,'Q1'],[1,'Q2'].
+            jsLabelsArray.AppendLine("[" & ServiceDate.Value & ",'" & JsText(ServiceDate.Key) & "']")
             cnt += 1
         Next
         jsLabelsArray.Append("];")
@@ -170,8 +170,8 @@ Public Class flotBarChart
                 If JSArrTemp.Length > 0 Then
                     JSArrTemp.Append(",")
                 End If
-                ' A point's x is the value Labels holds for its key. It matches the xLabel tick
-                ' only when that value is the label's position.
+                ' A point's x is the value Labels holds for its key. Its xLabel tick sits there
+                ' too.
                 JSArrTemp.AppendLine("[" & Consolidator.Points.Labels(p.Key) & "," & Convert.ToString(p.Value, System.Globalization.CultureInfo.InvariantCulture) & "]")
             Next
             JSData.Append(JSArrTemp.ToString)
