@@ -110,10 +110,10 @@ Public Class LogicDashboard
     End Sub
     Public Sub AddChart(ByVal Chart As dbChart, ByVal Title As String, ByVal ColSpan As Int16)
 
-        ' Once the list holds exactly ObjectCount items, further charts are ignored. Zero means no
+        ' Once the list holds ObjectCount items or more, further charts are ignored. Zero means no
         ' limit. Labels, grids and pivots also count toward the list size, but they are added
         ' without this check.
-        If ObjectCount > 0 And (LstCharts.Count = ObjectCount) Then Exit Sub
+        If ObjectCount > 0 And (LstCharts.Count >= ObjectCount) Then Exit Sub
 
 
         ' Widening applies only when the caller asks for 4 and data is already attached. 20 or
@@ -201,7 +201,7 @@ Public Class LogicDashboard
         LstCharts.Add(ChartInfoObj)
     End Sub
     Public Sub AddChart(ByVal Chart As dbChart, ByVal Title As String, ByVal Panel As dbObjectBase)
-        If ObjectCount > 0 And (LstCharts.Count = ObjectCount) Then Exit Sub
+        If ObjectCount > 0 And (LstCharts.Count >= ObjectCount) Then Exit Sub
         Chart.EnableZooming = EnableZooming
         Chart.Enable3D = Enable3D
         Chart.EnableCrossHair = EnableCrossHair
@@ -493,7 +493,7 @@ Public Class LogicDashboard
                         If DtLab.Rows.Count > 0 Then
 
                             Sb = New Text.StringBuilder
-                            Sb.Append("SELECT " & Col.Value)
+                            Sb.Append("SELECT [" & Col.Value & "]")
                             Sb.AppendLine(" FROM " & DtTable.TableName)
 
                             ' The tile's data is every value of the measure, unaggregated. Its
@@ -1221,15 +1221,14 @@ Public Class LogicDashboard
     ''' <summary>
     ''' Hands out widths from a 12-column row. VarNextContainer holds what is left of the current
     ''' row. A request narrower than the remainder is granted and subtracted. The exception is when
-    ''' the remainder plus the request is 9 to 11: then the whole remainder is returned and a new
-    ''' row starts. A request as wide as or wider than the remainder gets the remainder, and the row
-    ''' resets to 12. Examples: 4, 4, 4 returns 4, 4, 4 and closes the row; 6, 6 returns 6, 6; 4
-    ''' then 6 returns 4 and 6 with 2 left, so the next request of any width gets 2; with 8 left, a
-    ''' request of 2 gets 8.
+    ''' it would leave 1 to 3 columns: then the whole remainder is returned and a new row starts. A
+    ''' request as wide as or wider than the remainder gets the remainder, and the row resets to 12.
+    ''' Examples: 4, 4, 4 returns 4, 4, 4 and closes the row; 6, 6 returns 6, 6; 4 then 6 returns 4
+    ''' and 8, closing the row; with 8 left, a request of 2 gets 2.
     ''' </summary>
     Private Function NextContainer(ByVal ColSpan As Short) As Short
         If ColSpan < VarNextContainer Then
-            If (12 - (VarNextContainer + ColSpan)) < 4 AndAlso (12 - (VarNextContainer + ColSpan)) > 0 Then
+            If (VarNextContainer - ColSpan) < 4 AndAlso (VarNextContainer - ColSpan) > 0 Then
                 Dim VarReturn = VarNextContainer
                 VarNextContainer = 12
                 Return VarReturn
