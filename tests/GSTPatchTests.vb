@@ -115,9 +115,8 @@ Public Class GSTPatchTests
         Assert.Equal("~REFRESH-SL-TAXES|1", After(0))
     End Sub
 
-    <Fact>
-    Public Sub WizardRefusesAUserWhoIsNotSupervisor()
-        SessionTests.NewLogin()
+    ''' <summary>Shows the wizard and runs the steps on it, closing each message box it shows; returns their texts.</summary>
+    Private Shared Function MessagesWhile(ByVal Steps As Action(Of frmGSTPatch)) As List(Of String)
         Dim Shown As New List(Of String)
         Using Closer As New Timer With {.Interval = 100}
             AddHandler Closer.Tick, Sub()
@@ -130,10 +129,36 @@ Public Class GSTPatchTests
             Using Wizard As New frmGSTPatch
                 Wizard.Show()
                 Application.DoEvents()
-                Assert.True(Wizard.IsDisposed OrElse Not Wizard.Visible)
+                Steps(Wizard)
             End Using
         End Using
+        Return Shown
+    End Function
+
+    <Fact>
+    Public Sub WizardRefusesAUserWhoIsNotSupervisor()
+        SessionTests.NewLogin()
+        Dim Shown = MessagesWhile(Sub(Wizard) Assert.True(Wizard.IsDisposed OrElse Not Wizard.Visible))
         Assert.Contains(Shown, Function(s) s.Contains("Invalid LogIn"))
+    End Sub
+
+    <Fact>
+    Public Sub WizardWithNoGroupTaxesYetListsThePatchGroupsWithoutAnError()
+        ReferenceCompany()
+        Call New ClassGSTPatch().CreatePatchDataSet("11,12", 2, "185")
+        IO.File.Copy(ClassGSTPatch.PatchFile, ClassGSTPatch.PatchFile & ".keep", True)
+        SessionTests.NewLogin()
+        SharedMethods.ClsLOGICGlobal.IsSupervisorUser = True
+        IO.File.Copy(ClassGSTPatch.PatchFile & ".keep", ClassGSTPatch.PatchFile, True)
+        Dim Groups As Integer = 0
+        Dim Shown = MessagesWhile(Sub(Wizard)
+                                      Dim NextButton = CType(Wizard.Controls.Find("btnNext", True).Single, Button)
+                                      NextButton.PerformClick()
+                                      NextButton.PerformClick()
+                                      Groups = CType(Wizard.Controls.Find("lstTaxGroups", True).Single, ListView).Items.Count
+                                  End Sub)
+        Assert.Empty(Shown)
+        Assert.Equal(4, Groups)
     End Sub
 
 End Class
