@@ -104,6 +104,10 @@ Public Class FormTests
         Assert.True(CallPrivate(ModMain, "DBSettingsExists"))
         Dim Columns = SharedMethods.DbLogicDb.ExecuteQuery("SELECT * FROM QV_Rpt_Access").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray
         Assert.Equal({"Code", "UserCode", "ReportCode", "ReportTitle", "Load_Chart_On_Startup", "Load_Pivot_On_Startup", "Adv_DB_Settings"}, Columns)
+        ' A column that can't be added means the module is missing.
+        SharedMethods.DbLogicDb.Execute("DROP TABLE QV_Rpt_Access")
+        SharedMethods.DbLogicDb.Execute("CREATE VIEW QV_Rpt_Access AS SELECT 1 As Code")
+        Assert.False(CallPrivate(ModMain, "DBSettingsExists"))
     End Sub
 
     <Fact>
