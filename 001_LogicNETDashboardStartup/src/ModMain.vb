@@ -68,7 +68,7 @@ Module ModMain
         Return False
     End Function
     Private Function DBSettingsExists() As Boolean
-        Dim HasError As Boolean = True
+        Dim SettingsExist As Boolean = True
 
         ' Each column gets its own Try so that a failed ALTER does not stop the later columns from
         ' being added.
@@ -83,7 +83,7 @@ Module ModMain
                 End If
             End If
         Catch ex As Exception
-            HasError = False
+            SettingsExist = False
         End Try
 
         Try
@@ -95,7 +95,7 @@ Module ModMain
                 End If
             End If
         Catch ex As Exception
-            HasError = False
+            SettingsExist = False
         End Try
 
         Try
@@ -108,7 +108,7 @@ Module ModMain
                 End If
             End If
         Catch ex As Exception
-            HasError = False
+            SettingsExist = False
         End Try
 
         Try
@@ -121,10 +121,10 @@ Module ModMain
                 End If
             End If
         Catch ex As Exception
-            HasError = False
+            SettingsExist = False
         End Try
 
 
-        Return HasError
+        Return SettingsExist
     End Function
 End Module
