@@ -1248,10 +1248,10 @@ Public Class LogicDashboard
     Private Sub SetDataSource(ByVal Chart As dbChart, ByVal DtTable As DataTable, ByVal SetSeriesTypeOnly As Boolean)
         If DtTable.TableName = "" Then DtTable.TableName = "dtMain"
         Dim Sb As New Text.StringBuilder
-        Dim DicStringColumns As New Dictionary(Of String, String)
         Dim DicNumericColumns As New Dictionary(Of String, String)
+        Dim DicStringColumns As New Dictionary(Of String, String)
         ' Axes are picked automatically only when the chart has no series and no axis names.
-        ' DicStringColumns collects the numeric columns and DicNumericColumns the other columns. x
+        ' DicNumericColumns collects the numeric columns and DicStringColumns the other columns. x
         ' becomes the first non-numeric column and y the first numeric column. If there is more
         ' than one non-numeric column together with at least one numeric column, the second
         ' non-numeric column is added as a bar series.
@@ -1260,30 +1260,30 @@ Public Class LogicDashboard
                 If (Col.ColumnName.ToUpper <> "SNO_" AndAlso Col.ColumnName.ToUpper <> "S.NO." AndAlso Col.ColumnName.ToUpper <> "SNO.") OrElse Col.ColumnName.ToUpper = "SNO" Then
                     If Col.DataType Is GetType(Int32) OrElse Col.DataType Is GetType(Int16) OrElse Col.DataType Is GetType(Integer) OrElse Col.DataType Is GetType(Decimal) OrElse Col.DataType Is GetType(Double) OrElse Col.DataType Is GetType(Int16) Then
 
-                        If DicStringColumns.ContainsKey(Col.ColumnName) = False Then
-                            DicStringColumns.Add(Col.ColumnName, Col.ColumnName)
+                        If DicNumericColumns.ContainsKey(Col.ColumnName) = False Then
+                            DicNumericColumns.Add(Col.ColumnName, Col.ColumnName)
                         End If
 
 
                     Else
-                        If DicNumericColumns.ContainsKey(Col.ColumnName) = False Then
-                            DicNumericColumns.Add(Col.ColumnName, Col.ColumnName)
+                        If DicStringColumns.ContainsKey(Col.ColumnName) = False Then
+                            DicStringColumns.Add(Col.ColumnName, Col.ColumnName)
                         End If
                     End If
                 End If
 
             Next
-            If DicStringColumns.Count = 1 AndAlso DicNumericColumns.Count = 1 Then
-                Chart.xAxisFieldName = DicNumericColumns.Values(0)
-                Chart.yAxisFieldName = DicStringColumns.Values(0)
-            ElseIf DicStringColumns.Count = 1 AndAlso DicNumericColumns.Count > 1 Then
-                Chart.xAxisFieldName = DicNumericColumns.Values(0)
-                Chart.yAxisFieldName = DicStringColumns.Values(0)
-                Chart.AddSeries(DicNumericColumns.Values(1), dbChart.SeriesType.Bar)
-            ElseIf DicStringColumns.Count > 1 Then
-                Chart.xAxisFieldName = DicNumericColumns.Values(0)
-                Chart.yAxisFieldName = DicStringColumns.Values(0)
-                If DicNumericColumns.Count > 1 Then Chart.AddSeries(DicNumericColumns.Values(1), dbChart.SeriesType.Bar)
+            If DicNumericColumns.Count = 1 AndAlso DicStringColumns.Count = 1 Then
+                Chart.xAxisFieldName = DicStringColumns.Values(0)
+                Chart.yAxisFieldName = DicNumericColumns.Values(0)
+            ElseIf DicNumericColumns.Count = 1 AndAlso DicStringColumns.Count > 1 Then
+                Chart.xAxisFieldName = DicStringColumns.Values(0)
+                Chart.yAxisFieldName = DicNumericColumns.Values(0)
+                Chart.AddSeries(DicStringColumns.Values(1), dbChart.SeriesType.Bar)
+            ElseIf DicNumericColumns.Count > 1 Then
+                Chart.xAxisFieldName = DicStringColumns.Values(0)
+                Chart.yAxisFieldName = DicNumericColumns.Values(0)
+                If DicStringColumns.Count > 1 Then Chart.AddSeries(DicStringColumns.Values(1), dbChart.SeriesType.Bar)
             End If
 
         End If
