@@ -83,9 +83,6 @@ Imports System.Text
     Private Function PrepareData() As String
         ' This fills Consolidator.Points from the data source before the pivot is built.
         Consolidator.Consolidate(DataSource)
-        Dim isIrregular As Boolean = False
-        Dim MaxValue As Double
-        MaxValue = Consolidator.Points.MaxValue
         Dim sb As StringBuilder = New StringBuilder()
         If PivotTableAdv Then
             sb.AppendLine("var pivot = new dhx.Pivot(document.getElementById(""" & Me._ID & """), {")
@@ -111,7 +108,6 @@ Imports System.Text
         Dim strFields As New StringBuilder
         Dim dic As New Dictionary(Of String, String)
         Dim dicCols As New Dictionary(Of String, String)
-        Dim MaxValue As Double
         For Each col As DataColumn In DataSource.Columns
             ' Serial-number columns are left out of the rows, columns and values. They still
             ' appear in fieldList.

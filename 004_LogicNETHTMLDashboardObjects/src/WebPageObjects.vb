@@ -243,7 +243,6 @@ Public Class FontStyle
             ' CurrentColor is only set as a side effect of ToString. Read it after the call that
             ' produced the CSS it should match.
             _CurrentColor = ColorPallet(CollorPalletIndex)
-            Dim r As New Random
             ' ToString changes state: calling it twice on the same object gives different colours
             ' when a palette is set.
             CollorPalletIndex += 1
@@ -363,7 +362,6 @@ Public Class BackgroundStyle
                 PalletIndex = 0
             End If
             sb.Append("background: " & ColorPallet(PalletIndex) & "; ")
-            Dim r As New Random
             PalletIndex += 1
         Else
             If BackgroundColor IsNot Nothing Then

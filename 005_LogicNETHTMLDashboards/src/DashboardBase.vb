@@ -170,7 +170,6 @@ Public Class DashboardBase
                         info.PreviousEndDate = info.StartDate.Value.AddDays(-1)
                         info.PreviousStartDate = info.PreviousEndDate
                     Case DashboardPeriod.Week
-                        Dim DOW As DayOfWeek = Today.DayOfWeek
                         info.StartDate = Today.AddDays(-6)
                         info.EndDate = Today
 
