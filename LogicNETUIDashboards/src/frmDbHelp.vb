@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports CefSharp
 Imports CefSharp.WinForms
 
 Public Class frmDbHelp
@@ -29,7 +28,7 @@ Public Class frmDbHelp
 
     End Sub
 
-    Private Sub ChromeBrowser_FrameLoadEnd(sender As Object, e As FrameLoadEndEventArgs) Handles ChromeBrowser.FrameLoadEnd
+    Private Sub ChromeBrowser_FrameLoadEnd(sender As Object, e As CefSharp.FrameLoadEndEventArgs) Handles ChromeBrowser.FrameLoadEnd
         If [Shared].SharedMethods.ClsLOGICGlobal.ClsRDPUserSettings.SystemUnderRDPMode Then
             e.Frame.ExecuteJavaScriptAsync("document.addEventListener('contextmenu', function (ev) { ev.preventDefault(); });")
         End If
