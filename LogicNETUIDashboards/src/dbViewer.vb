@@ -14,6 +14,8 @@ Public Class dbViewer
     Public Event Loaded()
     Private VarLoad As Boolean
     Public Property ClsRep As ILogicReport
+    ''' <summary>Run in each loaded frame in RDP mode: the page then opens no context menu.</summary>
+    Friend Const NoContextMenuScript As String = "document.addEventListener('contextmenu', function (ev) { ev.preventDefault(); });"
     Public Sub LoadDashboard(ByVal FileName As String, ByVal DataSource As DataTable, ByVal dbPage As dbPage)
     End Sub
     Public Sub LoadDashboard(FileName As String)
@@ -79,7 +81,7 @@ Public Class dbViewer
     ''' </summary>
     Private Sub ChromeBrowser_FrameLoadEnd(sender As Object, e As CefSharp.FrameLoadEndEventArgs) Handles ChromeBrowser.FrameLoadEnd
         If SharedMethods.ClsLOGICGlobal.ClsRDPUserSettings.SystemUnderRDPMode Then
-            e.Frame.ExecuteJavaScriptAsync("document.addEventListener('contextmenu', function (ev) { ev.preventDefault(); });")
+            e.Frame.ExecuteJavaScriptAsync(NoContextMenuScript)
         End If
         ShowDB()
         If VarLoad Then

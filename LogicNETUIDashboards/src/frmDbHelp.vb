@@ -30,7 +30,7 @@ Public Class frmDbHelp
 
     Private Sub ChromeBrowser_FrameLoadEnd(sender As Object, e As CefSharp.FrameLoadEndEventArgs) Handles ChromeBrowser.FrameLoadEnd
         If [Shared].SharedMethods.ClsLOGICGlobal.ClsRDPUserSettings.SystemUnderRDPMode Then
-            e.Frame.ExecuteJavaScriptAsync("document.addEventListener('contextmenu', function (ev) { ev.preventDefault(); });")
+            e.Frame.ExecuteJavaScriptAsync(dbViewer.NoContextMenuScript)
         End If
     End Sub
 
