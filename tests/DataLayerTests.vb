@@ -24,6 +24,11 @@ Public Class DataLayerTests
             Assert.Equal({"B2", "B3"}, Dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Bill"))).OrderBy(Function(b) b).ToArray)
             Assert.Equal(650.0, Dt.Rows.Cast(Of DataRow).Sum(Function(r) CDbl(r("Amount"))))
         End Using
+        Using Sales As New ClassSalesDataAccess(Session)
+            Sales.HD.Vouch_Num.Select("Bill")
+            Sales.Builder.AddFilter(Sales.HD.Vouch_Num, FilterCriteria.In, "B3,B5")
+            Assert.Equal({"B3", "B5"}, Sales.ExecuteQuery(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Bill"))).OrderBy(Function(b) b).ToArray)
+        End Using
     End Sub
 
     <Fact>

@@ -165,7 +165,14 @@ Public Class ReportFilterInfo
                             FilterQuery.Append(Me.Field.ToString & " Like '%' + " & P1.ParameterName & " ")
 
                         Case FilterCriteria.In
-                            FilterQuery.Append(Me.Field.ToString & " IN(" & Value1 & ") ")
+                            ' Each item of the comma-separated list, quoted or not, is a parameter of its own.
+                            Dim InNames As New List(Of String)
+                            For Each Item In Split(CStr(Value1), ",")
+                                P1 = GetParameter(conn, Trim(Item).Trim("'"c))
+                                _Parameters.Add(P1)
+                                InNames.Add(P1.ParameterName)
+                            Next
+                            FilterQuery.Append(Me.Field.ToString & " IN(" & String.Join(",", InNames) & ") ")
 
                     End Select
                 End If
