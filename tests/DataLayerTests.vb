@@ -40,16 +40,22 @@ Public Class DataLayerTests
         AddSale(Db, 2, #4/2/2026#, 1, 40, "CH")
         AddSale(Db, 3, #4/2/2026#, 1, 70, "CR")
         Exec(Db, "INSERT INTO Sl_Head20262027 (Vouch_Code, Vouch_Date, Branch_Code, MPM_Code, net_amt) VALUES (4, '2026-04-02 00:00:00', 1, 1, 90)",
-             "INSERT INTO SL_MPM20262027 (Code, Vouch_Code, Cash_Amount, Cheque_Amount, Gift_Vouch_Amount, Credit_Amount) VALUES (1, 4, 60, 30, 0, 0)")
+             "INSERT INTO SL_MPM20262027 (Code, Vouch_Code, Cash_Amount, Cheque_Amount, Gift_Vouch_Amount, Credit_Amount) VALUES (1, 4, 60, 30, 0, 0)",
+             "INSERT INTO Sl_Head20262027 (Vouch_Code, Vouch_Date, Branch_Code, MPM_Code, net_amt) VALUES (5, '2026-04-02 00:00:00', 1, 2, 100)",
+             "INSERT INTO SL_MPM20262027 (Code, Vouch_Code, Cash_Amount, Cheque_Amount, Gift_Vouch_Amount, Credit_Amount, CC_Amount) VALUES (2, 5, 40, 0, 0, 0, 60)",
+             "INSERT INTO Sl_CC_Det20262027 (Code, MPM_Code, Vouch_Code, CC_No_Code, CC_Amount) VALUES (3, 2, 5, 1, 35), (4, 2, 5, 1, 25)",
+             "INSERT INTO CC_No_Mst (CC_No_Code, CC_Code) VALUES (1, 10)",
+             "INSERT INTO Setup_Masters (Code, Mst_Name, Mst_Type) VALUES (10, 'Visa', 'CC')")
         Using Payments As New ClassSaleMultiplePayment(Session)
             Payments.Period = ClassSaleMultiplePayment.PeriodAs.Daily
             Payments.UseDateFilter = True
             Payments.PropStartDate = #4/1/2026#
             Payments.PropEndDate = #4/3/2026#
             Dim Totals = Payments.ExecuteQuery(0).Rows.Cast(Of DataRow).GroupBy(Function(r) CStr(r("PaymentMode"))).ToDictionary(Function(g) g.Key, Function(g) g.Sum(Function(r) If(IsDBNull(r("Amount")), 0, CDbl(r("Amount")))))
-            Assert.Equal(200.0, Totals("Cash"))
+            Assert.Equal(240.0, Totals("Cash"))
             Assert.Equal(70.0, Totals("Credit"))
             Assert.Equal(30.0, Totals("Cheque"))
+            Assert.Equal(60.0, Totals("Visa"))
         End Using
     End Sub
 

@@ -253,7 +253,7 @@ Public Class ClassSaleMultiplePayment
             .AddTables(CPM, HD, SLM, SM, SCD, CNM)
             .Join(CPM.DateOfYear, HD.Vouch_Date)
             .Join(HD.Vouch_Code, SLM.Vouch_Code)
-            .Join(SLM.Code, SCD.Code)
+            .Join(SLM.Code, SCD.MPM_Code)
             .Join(SCD.CC_No_Code, CNM.CC_No_Code)
             .Join(SM.Code, CNM.CC_Code)
             .AddFilter(HD.MPM_Code, FilterCriteria.NotEquals, "0")
@@ -277,7 +277,7 @@ Public Class ClassSaleMultiplePayment
             ' The card type name fills PaymentMode here, where the other parts use a fixed
             ' label.
             .Select(SM.Mst_Name, "PaymentMode")
-            .Select(Aggregate.Sum, HD.net_amt, "Amount")
+            .Select(Aggregate.Sum, SCD.CC_Amount, "Amount")
         End With
     End Sub
 
