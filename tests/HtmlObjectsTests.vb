@@ -16,12 +16,14 @@ Public Class HtmlObjectsTests
         Using Page As New dbPage
             Page.Header = "Sales"
             Page.Add(Chart)
+            Page.Add(New dbChart With {.ChartType = dbChartBase.dbChartType.sparkline, .DataSource = Dt})
             Dim Html As String = Page.Build("file:///opt/dbscripts", "")
             Assert.Contains("ejChart", Html)
             Assert.Contains("name: 'Amount'", Html)
             Assert.Contains("{x: ""North"", y:150.5}", Html)
             Assert.Contains("{x: ""South"", y:80}", Html)
             Assert.Contains("file:///opt/dbscripts/16.1.0.37/js/web/ej.web.all.min.js", Html)
+            Assert.Contains("type:""line"",", Html)
         End Using
     End Sub
 

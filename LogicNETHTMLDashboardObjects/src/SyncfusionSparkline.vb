@@ -226,8 +226,8 @@ Public Class SyncfusionSparkline
             sbJson.AppendLine("xName:""" & ColsString.Values.ToList()(0) & """,")
             sbJson.AppendLine("yName:""" & ColsInt.Values.ToList()(0) & """,")
             ' This type key follows the one written in GenScript. In a JavaScript object literal
-            ' the later key wins, so multi-column sparklines always draw as columns.
-            sbJson.AppendLine("type:""column"",")
+            ' the later key wins, so it repeats the chosen type.
+            sbJson.AppendLine("type:""" & GetChartType() & """,")
         Else
             sbJson.AppendLine("dataSource: data" & ID & ",")
         End If
