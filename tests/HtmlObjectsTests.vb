@@ -25,6 +25,16 @@ Public Class HtmlObjectsTests
             Assert.Contains("file:///opt/dbscripts/16.1.0.37/js/web/ej.web.all.min.js", Html)
             Assert.Contains("type:""line"",", Html)
         End Using
+        ' A page of the plain template lists its script files.
+        Using Page As New dbPage With {.IsSyncfusion = False}
+            Assert.Contains("file:///opt/dbscripts/Content/assets/js/apps.min.js", Page.Build("file:///opt/dbscripts/", ""))
+        End Using
+        ' A tab page that was disposed is an empty tab.
+        Using Page As New dbPage, Tab As New dbPage
+            Tab.Dispose()
+            Page.AddPageInTab(Tab)
+            Assert.Contains("$(""#tab"").ejTab();", Page.Build("file:///opt/dbscripts", ""))
+        End Using
     End Sub
 
 End Class

@@ -554,6 +554,8 @@ Public Class dbPage
                 .AppendLine("<script src=""<<DOMAIN>>Content/assets/plugins/pace/pace.min.js""></script>")
                 .AppendLine("<script src=""<<DOMAIN>>Content/assets/plugins/pace/masonry.js""></script>")
                 .AppendLine("<!-- ================== END BASE JS ================== -->")
+                ' jQuery, bootstrap, the app scripts and the widget files, which App.init needs.
+                .AppendLine("^^SCRIPTFILES^^")
             Else
                 .AppendLine(vbTab + "<link href=""" + MainDomain + "/content/assets/plugins/jquery-ui/themes/base/minified/jquery-ui.min.css"" rel=""stylesheet"" />")
                 .AppendLine(vbTab + "<link href=""" + MainDomain + "/content/assets/css/style.min.css"" rel=""stylesheet"" />")
@@ -883,7 +885,7 @@ Public Class dbPage
         ' itself.
         If lstPages.Count > 1 Then
             For Each page In lstPages
-                For Each obj In page.Objects
+                For Each obj In If(page.Objects, New List(Of dbObjectBase))
                     For Each itm As String In obj.LstJSFiles
                         ' Files are deduplicated by their exact text before the domain is
                         ' substituted. LstJSFiles already holds the base list, so those are
